@@ -1,0 +1,65 @@
+Partial Class frm_BootTools
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnu_BootTools As System.Windows.Forms.MenuStrip
+    Friend WithEvents ttp_BootTools As System.Windows.Forms.ToolTip
+    Friend WithEvents mnu_File As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Module As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_New As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Comm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Help As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Open As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_File_Sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents smnu_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Domino As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Contatto As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Bralebex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_EnableComm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_DisableComm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_LoggerComm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Communication_Sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents smnu_ProgramComm As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_Processor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_UserManual As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_ReleaseNotes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_About As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_HelpSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents smnu_HelpSep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_Options As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Language As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tab_Memory As System.Windows.Forms.TabControl
+    Friend WithEvents tab_FlashMemory As System.Windows.Forms.TabPage
+    Friend WithEvents tab_EepromMemory As System.Windows.Forms.TabPage
+    Friend WithEvents sta_BootTools As System.Windows.Forms.StatusStrip
+    Friend WithEvents tab_Fuse As System.Windows.Forms.TabPage
+    Friend WithEvents dgv_FlashMemory As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column8 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents vsb_GridFlash As System.Windows.Forms.VScrollBar
+    Friend WithEvents tss_ModuleSelected As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblNameFlash As System.Windows.Forms.Label
+    Friend WithEvents dlg_OpenFile As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents tss_PicSelected As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tss_Sep1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents smnu_FileNameTest As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Option_Sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents txt_Address As System.Windows.Forms.TextBox
+    Friend WithEvents tss_UsbAutoChk As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tss_Sep2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents smnu_File_Sep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents smnu_Path_File1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Path_File2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Path_File3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents smnu_Path_File4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblNameEEprom As System.Windows.Forms.Label
+    Friend WithEvents dgv_EEpromMemory As System.Windows.Forms.DataGridView
+    Friend WithEvents vsb_GridEEprom As System.Windows.Forms.VScrollBar
+
+End Class

@@ -1,0 +1,111 @@
+Option Explicit On
+
+Imports System.IO.Ports
+Imports System.Threading.Thread
+Imports System.Security.Cryptography
+
+Module mod_Public
+    Public SelectedMod As t_ModStructure
+    Structure t_ModStructure
+        Dim PIC_Index As UInt16
+        Dim PIC_Structure() As mod_Domino.t_PIC_Structure
+        Dim Module_Structure As mod_Domino.t_Module_Structure
+    End Structure
+
+    Public PIC_Tag_Array() As Integer
+    Public PIC_Fuse_Tag_Array() As Integer
+    Public ModuleType_Tag_Array() As Integer
+
+
+    Public Module_Tag_Array() As Integer
+
+
+    Public DominoSelected As Boolean
+    Public ContattoSelected As Boolean
+    Public BralebexSelected As Boolean
+    Public CyvatorSelected As Boolean
+
+    Public PicSwitchCounter As Byte
+
+    Public FwRevString As String
+
+    Public UsbAutoChk As Boolean
+    Public TestMode As Boolean
+    Public EndOfLineTestMode As Boolean
+
+    Public ProtoModuleMode As Boolean
+    Public NorrabexModuleMode As Boolean
+    Public ElrotorModuleMode As Boolean
+    Public CyvatorModuleMode As Boolean
+
+
+    Public WebconTick As Boolean
+
+
+    Public FlashMemory() As Byte
+    Public EepromMemory() As Byte
+    Public FuseMemory() As Byte
+
+    ''' <summary>
+    ''' Assigning one array variable to another shares the same bytes. A mirror stays independent
+    ''' only if it is filled with a copy.
+    ''' </summary>
+    Public FlashMemoryMirror() As Byte
+    Public EepromMemoryMirror() As Byte
+    Public FuseMemoryMirror() As Byte
+
+    ''' <summary>
+    ''' A Byte holds 0 to 255. Going past 255 raises OverflowException while integer overflow checks
+    ''' are on.
+    ''' </summary>
+    Public PicPointerArray As Byte
+    Public MaxPicPointerArray As Byte
+    Public FirstAddFlash As Integer
+    Public FirstAddEEprom As Integer
+    Public FirstAddFuse As Integer
+
+
+    Public LastAdd As Integer
+    Public StartAdd As Integer
+    Public StopAdd As Integer
+    Public StartAddBck As Integer
+    Public StopAddBck As Integer
+
+
+    Public Abort_Event As Boolean
+    Public View_Release_Notes As Boolean
+
+    Public Buffer_TX() As Byte
+    Public Buffer_RX() As Byte
+
+    Public File_Open As Boolean
+    Public FileNameTestON As Boolean
+    Public FullPath As String
+    Public PathName As String
+    Public FileName As String
+    Public FileString() As String
+
+
+    Public FullPathLogFile As String
+    Public PathNameLogFile As String
+
+    ''' <summary>
+    ''' VB array bounds are inclusive, so (3) gives four elements with indexes 0 to 3, and PathErase
+    ''' has the same four indexes.
+    ''' </summary>
+    Public PathFileName(3) As String
+    Public PathErase(3) As Boolean
+
+    Public McpDfcp_18F_FW_Rev As UInt16
+    Public McpDfcp_Main_FW_Rev As UInt16
+
+    Public Pointer As Integer
+
+    Public BootInProgress As Boolean
+    Public AbortedByUser As Boolean
+
+    Public OldSetting As String
+
+    Public TempDFInterface As String
+
+End Module
