@@ -45,7 +45,8 @@ Public Class clsBoard
         PutMem(IRAM, &H7FFFFA, New Byte() {2, 0, 0, 0, 0, 1})
     End Sub
     Public Sub Setup()
-        'Values derived from the configuration: PIC32 bridge RAM (version, IP), module MAC
+        'Values derived from the configuration: erased image, PIC32 bridge RAM (version, IP), module MAC
+        EraseAll()
         PutMem(IRAM, &H410, New Byte() {FwMinor, FwMajor})
         PutMem(IRAM, &H41A, GetMem(IRAM, &H7FFF00, 4))
         IRAM(&H7FFFFF) = ModuleID
@@ -67,13 +68,11 @@ Public Class clsBoard
         End If
         If Not IsPlus() Then Return If(n >= 7, 7, 0)
         ' DXP+ interface: length-prefixed frames, or direct 7-byte frames while the driver uses
-        ' direct framing on it. The frame that checks and fills what arrived is taken.
+        ' direct framing on it (DXPDriver's DXP+ frames carry 4 data bytes or more).
         If n < 3 Then Return 0
         Dim l As Integer = If(b(2) = 0, 256, b(2)) + 4
-        If n = l AndAlso DChk(b, l) Then Return l
         If IsDXPP(b(1)) Then Return If(n >= l, l, 0)
-        If n >= 7 AndAlso DChk(b, 7) Then Return 7
-        If b(2) = 0 AndAlso n >= 4 AndAlso DChk(b, 4) Then Return 4
+        If n >= 7 AndAlso DChk(b, 7) AndAlso (n = 7 OrElse Not (n >= l AndAlso DChk(b, l))) Then Return 7
         If n >= l AndAlso DChk(b, l) Then Return l
         Return 0
     End Function
@@ -237,11 +236,12 @@ Public Class clsBoard
 
     ''''''''''''''''''''''''''''''''' DXP '''''''''''''''''''''''''''''''''
     Private Function AnswerDXP(ByVal f() As Byte) As Byte()
-        Dim bPlus As Boolean = IsPlus() AndAlso f.Length <> 7 OrElse (IsPlus() AndAlso f(2) = 3)
-        If IsDXPP(f(1)) Then bPlus = True
+        Dim bPlus As Boolean = IsDXPP(f(1)) OrElse (IsPlus() AndAlso f.Length <> 7)
         If Not DChk(f, f.Length) Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
         ''''' REQUEST LAYOUT (align here with DXPDriver's senders) '''''
         ' direct: [SlaveAddress][code][4 payload][check]; DXP+: [SlaveAddress][code][len][data][check]
+        ' (DXPDriver modProcess): "@" 0 0 0 0; "B" type adr H L; "E" id index H L; "D" adrH adrL H L;
+        ' "X" a A2 A1 A0 n; "Y" a A2 A1 A0 n data; "U" mode A3 A2 A1 A0 data
         Dim d() As Byte
         If bPlus Then
             d = New Byte(f.Length - 5) {} : Array.Copy(f, 3, d, 0, d.Length)
@@ -249,9 +249,8 @@ Public Class clsBoard
             d = New Byte(3) {} : Array.Copy(f, 2, d, 0, 4)
         End If
         Select Case Chr(f(1))
-            Case "@"    'Whois: [0][ID][VER] (DXP+) or [0][0][ID][VER] (direct), answer code &H80
-                Dim r() As Byte = If(bPlus, New Byte() {0, InterfaceID(), DXPVersion}, New Byte() {0, 0, InterfaceID(), DXPVersion})
-                Return DReply(New Byte() {f(0), &H80}, bPlus, r)
+            Case "@"    'Whois: [0][0][ID][VER], answer code &H80
+                Return DReply(New Byte() {f(0), &H80}, bPlus, New Byte() {0, 0, InterfaceID(), DXPVersion})
             Case "A", "B", "Q", "R"     'bus message [type][address][data H][data L]
                 If d.Length < 4 Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 Return DReply(f, bPlus, BusMessage(d))
@@ -265,30 +264,25 @@ Public Class clsBoard
                 If Not WriteMem(a, d, 2, 2) Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 TrackValidation(a, ((CInt(d(2)) << 8) Or d(3)) = If(Family = "pic16", &H3FFF, &HFFFF))
                 Return DReply(f, bPlus, New Byte() {d(0), d(1), d(2), d(3)})
-            Case "X", "Y", "U", "_"     'DXP+ [op][A3][A2][A1][A0][n][data]: X read, Y write, U/_ boot
-                If d.Length < 6 Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
-                Dim a As UInteger = Code(d, 1), n As Integer = d(5)
+            Case "X", "Y"   'DXP+ read / write: [a][A2][A1][A0][n] (+ n data); answer: the n bytes
+                If d.Length < 5 OrElse (f(1) = Asc("Y") AndAlso d.Length < 5 + d(4)) Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
+                Dim a As Integer = (CInt(d(1)) << 16) Or (CInt(d(2)) << 8) Or d(3)
+                If f(1) = Asc("Y") Then
+                    Dim bData(d(4) - 1) As Byte : Array.Copy(d, 5, bData, 0, d(4)) : PutMem(EEPROM, a, bData)
+                End If
+                Return DReply(f, True, GetMem(EEPROM, a, d(4), &HFF))
+            Case "U", "_"   'DXP+ boot: [mode][A3][A2][A1][A0][data]; answer: [status][A2][A1][A0][data]
+                If d.Length < 5 Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
+                Dim a As UInteger = Code(d, 1), n As Integer = d.Length - 5
                 Dim r(3 + n) As Byte
-                r(0) = 1 : r(1) = CByte((a >> 16) And &HFF) : r(2) = CByte((a >> 8) And &HFF) : r(3) = CByte(a And &HFF)
-                Select Case Chr(f(1))
-                    Case "X"
-                        Array.Copy(GetMem(EEPROM, CInt(a And &HFFFFFF), n, &HFF), 0, r, 4, n)
-                    Case "Y"
-                        If d.Length < 6 + n Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
-                        Dim bData(n - 1) As Byte : Array.Copy(d, 6, bData, 0, n)
-                        PutMem(EEPROM, CInt(a And &HFFFFFF), bData)
-                        Array.Copy(bData, 0, r, 4, n)
-                    Case Else
-                        If d(0) = 0 AndAlso a = ActCode Then
-                            BootMode = True
-                        ElseIf d(0) = &H55 AndAlso a = RstCode Then
-                            BootMode = False
-                        ElseIf d(0) = &H55 AndAlso BootMode AndAlso d.Length >= 6 + n AndAlso WriteMem(CInt(a), d, 6, n) Then
-                            Array.Copy(d, 6, r, 4, n)
-                        Else
-                            Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
-                        End If
-                End Select
+                r(0) = 1 : r(1) = d(2) : r(2) = d(3) : r(3) = d(4) : Array.Copy(d, 5, r, 4, n)
+                If d(0) = 0 AndAlso a = ActCode Then
+                    BootMode = True
+                ElseIf d(0) = &H55 AndAlso a = RstCode Then
+                    BootMode = False
+                ElseIf Not (d(0) = &H55 AndAlso BootMode AndAlso WriteMem(CInt(a), d, 5, n)) Then
+                    r = New Byte(3 + n) {} : r(3) = &HFF    'refused: status 0, same length
+                End If
                 Return DReply(f, True, r)
         End Select
         Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
