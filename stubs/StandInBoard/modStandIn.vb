@@ -19,7 +19,7 @@
 Imports System.Net
 Imports System.Net.Sockets
 
-Module modStandIn
+Public Module modStandIn
     Public Board As New clsBoard
 
     Function Main(ByVal args() As String) As Integer
@@ -57,15 +57,31 @@ Module modStandIn
         If sAct <> "" Then Board.ActCode = CUInt(Num("0x" & sAct.Replace("0x", "")))
         If sRst <> "" Then Board.RstCode = CUInt(Num("0x" & sRst.Replace("0x", "")))
         Board.Setup()
-        Dim lsn As New TcpListener(IPAddress.Loopback, iPort)
-        lsn.Start()
+        Listen(Board, iPort)
         Console.WriteLine("StandInBoard (a stand-in device) on 127.0.0.1:" & iPort & ": " &
                           If(Board.DXPKind = "", "NORRORIX", Board.DXPKind) & " " & Board.Family & " ID " & Board.ModuleID)
-        Do
-            Using c As TcpClient = lsn.AcceptTcpClient()
-                Serve(Board, c)
-            End Using
-        Loop
+        Threading.Thread.Sleep(Threading.Timeout.Infinite)
+        Return 0
+    End Function
+    
+    ' Plays brd on 127.0.0.1:iPort from a background thread, one connection at a time
+    ' (call brd.Setup() first). Stop() on the listener ends it.
+    
+    Public Function Listen(ByVal brd As clsBoard, ByVal iPort As Integer) As TcpListener
+        Dim lsn As New TcpListener(IPAddress.Loopback, iPort)
+        lsn.Start()
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Do
+                                                  Using c As TcpClient = lsn.AcceptTcpClient()
+                                                      Serve(brd, c)
+                                                  End Using
+                                              Loop
+                                          Catch
+                                          End Try
+                                      End Sub)
+        t.IsBackground = True : t.Start()
+        Return lsn
     End Function
     ''''''''''''''''''''''''''''''''''''''''''
     ' Serves one connection: whole frames in, one answer each. Bytes that make no whole frame
