@@ -49,17 +49,17 @@ Public Class frm_About
       Dim FileName As String
 
       Select Case modLanguage.Language
-        Case modLanguage.Languages.Italian
+        Case modLanguage.L_ITALIAN
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\IT\ReleasNotes_IT.txt"
-        Case modLanguage.Languages.UK
+        Case modLanguage.L_ENGLISH
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\UK\ReleasNotes_UK.txt"
-        Case modLanguage.Languages.Chinese
+        Case modLanguage.L_CHINESE
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\RC\ReleasNotes_RC.txt"
-        Case modLanguage.Languages.French
+        Case modLanguage.L_FRENCH
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\FR\ReleasNotes_FR.txt"
-        Case modLanguage.Languages.Greek
+        Case modLanguage.L_GERMAN
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\GR\ReleasNotes_GR.txt"
-        Case modLanguage.Languages.Spanisch
+        Case modLanguage.L_SPANISH
           FileName = My.Application.Info.DirectoryPath & "\Release Notes\ES\ReleasNotes_ES.txt"
         ' Any other language falls back to the English notes.
         Case Else
@@ -68,7 +68,7 @@ Public Class frm_About
 
       ' If the file is missing, the box stays empty and loading ends after the message.
       If IO.File.Exists(FileName) = False Then
-        MsgBox(modLanguage.String_Errors(modLanguage.Errors.FILE_NOT_EXISTS), MsgBoxStyle.Critical, modLanguage.String_Errors(modLanguage.Errors.ERROR))
+        MsgBox(modLanguage.String_Errors(1), MsgBoxStyle.Critical, modLanguage.String_Errors(0))
         rtb_Release_Notes.Text = ""
         Exit Sub
       End If

@@ -19,7 +19,7 @@ Partial Public Class frm_BootTools
         PathName = My.Application.Info.DirectoryPath
         PathNameLogFile = My.Application.Info.DirectoryPath & "\BootPIC_LogFile"
 
-        Language = ELanguage.English
+        Language = L_ENGLISH
         ReadIniFile()
         SetLanguage("BootTools", Me, mnu_BootTools, Nothing, Nothing, sta_BootTools, ttp_BootTools)
         SetLanguage("BootTools", Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
@@ -231,10 +231,10 @@ Partial Public Class frm_BootTools
         GalvaFen.clsDriver.RemoteIPEnabled = False
 
         ' USB Automatic Update
-        tss_UsbAutoChk.Text = String_LMsg(ELString_LMsg.sl_Msg2)
+        tss_UsbAutoChk.Text = String_LMsg(2)
         ' The status text defaults to the "off" message and switches only when UsbAutoChk is set.
         If UsbAutoChk = True Then
-            tss_UsbAutoChk.Text = String_LMsg(ELString_LMsg.sl_Msg1)
+            tss_UsbAutoChk.Text = String_LMsg(1)
         End If
 
         Me.CenterToScreen()
@@ -303,13 +303,13 @@ Partial Public Class frm_BootTools
                         lmnuChoiceDesc.Text = Domino_Structure.Module_Structure(j).Module_Name
                         ' Fox_Beet_Module entries are always listed. Proto and Norrabex entries
                         ' appear only with the /PROTO or /NORRABEX switch.
-                        If Domino_Structure.Module_Structure(j).Module_Status = ELModule_Status.Fox_Beet_Module Then
+                        If Domino_Structure.Module_Structure(j).Module_Status = RELEASED_MOD Then
                             lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                             AddHandler lmnuChoiceDesc.Click, AddressOf DominoModuleName_click
 
                         Else
                             ' LA VISUALIZZAZIONE VIENE FATTA SOLO SE SI SEGUE LA SINTASSI "SW /PROTO" OPPURE "SW /NORRABEX"
-                            If ProtoModuleMode = True And Domino_Structure.Module_Structure(j).Module_Status = ELModule_Status.Proto_Module Then
+                            If ProtoModuleMode = True And Domino_Structure.Module_Structure(j).Module_Status = PROTO_MOD Then
                                 lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                                 ' Count - 1 addresses the item added on the line above, so the
                                 ' colour and icon go on that entry only.
@@ -319,7 +319,7 @@ Partial Public Class frm_BootTools
                                 AddHandler lmnuChoiceDesc.Click, AddressOf DominoModuleName_click
                             End If
 
-                            If NorrabexModuleMode = True And Domino_Structure.Module_Structure(j).Module_Status = ELModule_Status.Norrabex_Module Then
+                            If NorrabexModuleMode = True And Domino_Structure.Module_Structure(j).Module_Status = NORRABEX_ONLY Then
                                 lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).ForeColor = System.Drawing.Color.DeepSkyBlue
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).Image = My.Resources.Norrabex
@@ -367,11 +367,11 @@ Partial Public Class frm_BootTools
                         Dim lmnuChoiceDesc As ToolStripMenuItem
                         lmnuChoiceDesc = New ToolStripMenuItem
                         lmnuChoiceDesc.Text = Contatto_Structure.Module_Structure(j).Module_Name
-                        If Contatto_Structure.Module_Structure(j).Module_Status = ELModule_Status.Fox_Beet_Module Then
+                        If Contatto_Structure.Module_Structure(j).Module_Status = RELEASED_MOD Then
                             lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                             AddHandler lmnuChoiceDesc.Click, AddressOf ContattoModuleName_click
                         Else
-                            If ProtoModuleMode = True And Contatto_Structure.Module_Structure(j).Module_Status = ELModule_Status.Proto_Module Then
+                            If ProtoModuleMode = True And Contatto_Structure.Module_Structure(j).Module_Status = PROTO_MOD Then
                                 lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).ForeColor = System.Drawing.Color.Red
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).Image = My.Resources.Gear3
@@ -379,7 +379,7 @@ Partial Public Class frm_BootTools
                                 AddHandler lmnuChoiceDesc.Click, AddressOf ContattoModuleName_click
                             End If
 
-                            If NorrabexModuleMode = True And Contatto_Structure.Module_Structure(j).Module_Status = ELModule_Status.Norrabex_Module Then
+                            If NorrabexModuleMode = True And Contatto_Structure.Module_Structure(j).Module_Status = NORRABEX_ONLY Then
                                 lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).ForeColor = System.Drawing.Color.DeepSkyBlue
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).Image = My.Resources.Norrabex
@@ -425,11 +425,11 @@ Partial Public Class frm_BootTools
                         Dim lmnuChoiceDesc As ToolStripMenuItem
                         lmnuChoiceDesc = New ToolStripMenuItem
                         lmnuChoiceDesc.Text = Bralebex_Structure.Module_Structure(j).Module_Name
-                        If Bralebex_Structure.Module_Structure(j).Module_Status = ELModule_Status.Fox_Beet_Module Then
+                        If Bralebex_Structure.Module_Structure(j).Module_Status = RELEASED_MOD Then
                             lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                             AddHandler lmnuChoiceDesc.Click, AddressOf BralebexModuleName_click
                         Else
-                            If ProtoModuleMode = True And Bralebex_Structure.Module_Structure(j).Module_Status = ELModule_Status.Proto_Module Then
+                            If ProtoModuleMode = True And Bralebex_Structure.Module_Structure(j).Module_Status = PROTO_MOD Then
                                 lmnuChoice.DropDownItems.Add(lmnuChoiceDesc)
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).ForeColor = System.Drawing.Color.Red
                                 lmnuChoice.DropDown.Items(lmnuChoice.DropDownItems.Count - 1).Image = My.Resources.Gear3

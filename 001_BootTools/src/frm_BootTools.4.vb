@@ -95,7 +95,7 @@ Partial Public Class frm_BootTools
             'only 16F87x
             If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H105UI Then
                 'module id equal to device id?
-                If SelectedMod.Module_Structure.Bus_Type = modprotocol.BUSTYPE.S_BUS Then
+                If SelectedMod.Module_Structure.Bus_Type = DOMINO_BUS Then
                     'S BUS
                     If SelectedMod.Module_Structure.Module_ID > 1 Then
                         'Module_ID decoded in dipswitch
@@ -294,9 +294,9 @@ Partial Public Class frm_BootTools
                         ' Only S bus modules with Boot_Protocol at or above EVDELIA, and U bus
                         ' modules, react to USB changes. Both also need a non-zero
                         ' Str_Add_Validation and a Str_Validation. Every other bus is ignored.
-                        If SelectedMod.Module_Structure.Bus_Type = BUSTYPE.S_BUS Then
+                        If SelectedMod.Module_Structure.Bus_Type = DOMINO_BUS Then
                             'S bus
-                            If (SelectedMod.Module_Structure.Boot_Protocol >= MODULE_LANGUAGE.EVDELIA) Then
+                            If (SelectedMod.Module_Structure.Boot_Protocol >= NORRORIX_MCPXT_DFCP_WEBS) Then
                                 'only for modules using the NORRORIX driver
                                 If (SelectedMod.Module_Structure.Str_Add_Validation <> 0) And _
                                     (SelectedMod.Module_Structure.Str_Validation <> Nothing) Then
@@ -315,7 +315,7 @@ Partial Public Class frm_BootTools
                                     End If
                                 End If
                             End If
-                        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.U_BUS Then
+                        ElseIf SelectedMod.Module_Structure.Bus_Type = CONTATTO_BUS Then
                             'X bus USB module
                             If (SelectedMod.Module_Structure.Str_Add_Validation <> 0) And _
                                     (SelectedMod.Module_Structure.Str_Validation <> Nothing) Then
@@ -381,9 +381,9 @@ Partial Public Class frm_BootTools
     ' ******************************************************************************************************************
     Private Sub Smnu_EnableComm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles smnu_EnableComm.Click
         Dim ReturnValue As Integer      'Response from msgboxes
-        If SelectedMod.Module_Structure.Bus_Type = BUSTYPE.S_BUS Then
+        If SelectedMod.Module_Structure.Bus_Type = DOMINO_BUS Then
             'S bus
-            If (SelectedMod.Module_Structure.Boot_Protocol < MODULE_LANGUAGE.EVDELIA) Then
+            If (SelectedMod.Module_Structure.Boot_Protocol < NORRORIX_MCPXT_DFCP_WEBS) Then
                 'only domino so open DXP driver
                 If TempDFInterface.Length > 0 Then
                     'previous remote connection
@@ -426,7 +426,7 @@ Partial Public Class frm_BootTools
                     DXPDriver.clsDriver.frmDRV.ClosePort()
                     DXPDriver.clsDriver.RemoteIPEnabled = False
                 End If
-            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= MODULE_LANGUAGE.EVDELIA) Then
+            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= NORRORIX_MCPXT_DFCP_WEBS) Then
                 'CC cheetah expert or EVDELIA so open NORRORIX driver
                 'open direct connection only
                 clsDriver.URIType = "/x/fxpxt/domino"
@@ -452,7 +452,7 @@ Partial Public Class frm_BootTools
             Else
                 'if we are here we made some error !!! 
             End If
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.U_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = CONTATTO_BUS Then
             'X bus USB module so check that the device no is the same of selected module
             'open direct connection or trough DFMS
             clsDriver.URIType = "/x/fxpxt/contatto"
@@ -472,7 +472,7 @@ Partial Public Class frm_BootTools
                     ReturnValue = MsgBox(String_Warnings(51), MsgBoxStyle.Exclamation, String_Warnings(0))
                 End If
             End If
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.X_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = BRALEBEX Then
             'RS485 X bus open direct connection or trough DFMS
             clsDriver.URIType = "/x/fxpxt/contatto"
             If (SelectedMod.Module_Structure.Str_Add_Validation <> 0) And _
@@ -482,7 +482,7 @@ Partial Public Class frm_BootTools
                 clsDriver.ShowDriver(Nothing)
                 Me.BringToFront()
             End If
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.E_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = CYVATOR Then
             'RS485 E bus open direct connection
             clsDriver.URIType = "/x/fxpxt/contatto"
             If (SelectedMod.Module_Structure.Str_Add_Validation <> 0) And _
@@ -512,23 +512,23 @@ Partial Public Class frm_BootTools
     Private Sub Smnu_DisableComm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles smnu_DisableComm.Click
         ' Each close is wrapped so that a failure is only logged and the menu click never raises
         ' an exception.
-        If (SelectedMod.Module_Structure.Bus_Type = BUSTYPE.S_BUS) Then
+        If (SelectedMod.Module_Structure.Bus_Type = DOMINO_BUS) Then
             'S-bus
             'closing DXP driver
-            If (SelectedMod.Module_Structure.Boot_Protocol < MODULE_LANGUAGE.EVDELIA) Then
+            If (SelectedMod.Module_Structure.Boot_Protocol < NORRORIX_MCPXT_DFCP_WEBS) Then
                 Try
                     DXPDriver.clsDriver.frmDRV.ClosePort()
                 Catch ex As Exception
                     Write_LogFile(ex, "smnu_DisableComm_Click()")
                 End Try
-            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= MODULE_LANGUAGE.EVDELIA) Then
+            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= NORRORIX_MCPXT_DFCP_WEBS) Then
                 Try
                     clsDriver.frmDRV.ClosePort()
                 Catch ex As Exception
                     Write_LogFile(ex, "smnu_DisableComm_Click()")
                 End Try
             End If
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.U_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = CONTATTO_BUS Then
             'X bus USB module
             'closing NORRORIX driver
             Try
@@ -536,7 +536,7 @@ Partial Public Class frm_BootTools
             Catch ex As Exception
                 Write_LogFile(ex, "smnu_DisableComm_Click()")
             End Try
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.X_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = BRALEBEX Then
             'X bus RS485 module
             'closing NORRORIX driver
             Try
@@ -544,7 +544,7 @@ Partial Public Class frm_BootTools
             Catch ex As Exception
                 Write_LogFile(ex, "smnu_DisableComm_Click()")
             End Try
-        ElseIf SelectedMod.Module_Structure.Bus_Type = BUSTYPE.E_BUS Then
+        ElseIf SelectedMod.Module_Structure.Bus_Type = CYVATOR Then
             'E bus RS485 module
             'closing NORRORIX driver
             Try
@@ -572,23 +572,23 @@ Partial Public Class frm_BootTools
     '  25/01/2012         Added ShowLogger property
     ' ******************************************************************************************************************
     Private Sub Smnu_LoggerComm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles smnu_LoggerComm.Click
-        If (SelectedMod.Module_Structure.Bus_Type = BUSTYPE.S_BUS) Then
+        If (SelectedMod.Module_Structure.Bus_Type = DOMINO_BUS) Then
             'S-bus
             'logger of DXP or NORRORIX driver
-            If (SelectedMod.Module_Structure.Boot_Protocol < MODULE_LANGUAGE.EVDELIA) Then
+            If (SelectedMod.Module_Structure.Boot_Protocol < NORRORIX_MCPXT_DFCP_WEBS) Then
                 DXPDriver.clsDriver.ShowLogger()
-            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= MODULE_LANGUAGE.EVDELIA) Then
+            ElseIf (SelectedMod.Module_Structure.Boot_Protocol >= NORRORIX_MCPXT_DFCP_WEBS) Then
                 clsDriver.ShowLogger()
             End If
-        ElseIf (SelectedMod.Module_Structure.Bus_Type = BUSTYPE.U_BUS) Then
+        ElseIf (SelectedMod.Module_Structure.Bus_Type = CONTATTO_BUS) Then
             'X bus USB module
             'logger of NORRORIX driver
             clsDriver.ShowLogger()
-        ElseIf (SelectedMod.Module_Structure.Bus_Type = BUSTYPE.X_BUS) Then
+        ElseIf (SelectedMod.Module_Structure.Bus_Type = BRALEBEX) Then
             'X bus RS485 module
             'logger of NORRORIX driver
             clsDriver.ShowLogger()
-        ElseIf (SelectedMod.Module_Structure.Bus_Type = BUSTYPE.E_BUS) Then
+        ElseIf (SelectedMod.Module_Structure.Bus_Type = CYVATOR) Then
             'E bus RS485 module
             'logger of NORRORIX driver
             clsDriver.ShowLogger()

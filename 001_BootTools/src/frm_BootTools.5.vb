@@ -329,17 +329,17 @@ Partial Public Class frm_BootTools
             ' Any language without a case here falls back to the English manual. CA uses the RC
             ' folder.
             Select Case Language
-                Case SupportedLanguage.IT 'Italiano
+                Case L_ITALIAN 'Italiano
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\IT\BootTools_MIT.pdf"                 'user manual Italian
-                Case SupportedLanguage.UK 'Inglese
+                Case L_ENGLISH 'Inglese
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\UK\BootTools_MUK.pdf"                 'user manual English
-                Case SupportedLanguage.CA
+                Case L_CHINESE
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\RC\BootTools_MRC.pdf"                 'user manual
-                Case SupportedLanguage.FR 'Francese
+                Case L_FRENCH 'Francese
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\FR\BootTools_MFR.pdf"                 'user manual French
-                Case SupportedLanguage.GR 'Tedesco
+                Case L_GERMAN 'Tedesco
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\GR\BootTools_MGR.pdf"                 'user manual German
-                Case SupportedLanguage.ES 'Spanish
+                Case L_SPANISH 'Spanish
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\ES\BootTools_MES.pdf"                 'user manual Spanish
                 Case Else
                     CompleteFilePath = My.Application.Info.DirectoryPath & "\PDF\UK\BootTools_MUK.pdf"                 'user manual Default English

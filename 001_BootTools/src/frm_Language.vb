@@ -8,12 +8,12 @@ Public Class frm_Language
 
             ' Checking a button here fires no Click, so opening the dialog changes no setting. If
             ' Language matches no case, no button is checked.
-            Case LNG.Italian : Me.opt_Ita.Checked = True
-            Case LNG.English : Me.opt_Eng.Checked = True
-            Case LNG.Chinese : Me.opt_Chi.Checked = True
-            Case LNG.French : Me.opt_Fra.Checked = True
-            Case LNG.German : Me.opt_Ger.Checked = True
-            Case LNG.Spanish : Me.opt_Spa.Checked = True
+            Case L_ITALIAN : Me.opt_Ita.Checked = True
+            Case L_ENGLISH : Me.opt_Eng.Checked = True
+            Case L_CHINESE : Me.opt_Chi.Checked = True
+            Case L_FRENCH : Me.opt_Fra.Checked = True
+            Case L_GERMAN : Me.opt_Ger.Checked = True
+            Case L_SPANISH : Me.opt_Spa.Checked = True
 
         End Select
 
@@ -36,32 +36,32 @@ Public Class frm_Language
         If strName = opt_Ita.Name Then
 
             ' Personalizza il set di caratteri con quelli Italiani.
-            Call ChooseLanguage(LNG.Italian)
+            Call ChooseLanguage(L_ITALIAN)
 
         ElseIf strName = opt_Eng.Name Then
 
             ' Personalizza il set di caratteri con quelli Inglesi.
-            Call ChooseLanguage(LNG.English)
+            Call ChooseLanguage(L_ENGLISH)
 
         ElseIf strName = opt_Chi.Name Then
 
             ' Personalizza il set di caratteri con quelli Cinesi.
-            Call ChooseLanguage(LNG.Chinese)
+            Call ChooseLanguage(L_CHINESE)
 
         ElseIf strName = opt_Fra.Name Then
 
             ' Personalizza il set di caratteri con quelli Francesi.
-            Call ChooseLanguage(LNG.French)
+            Call ChooseLanguage(L_FRENCH)
 
         ElseIf strName = opt_Ger.Name Then
 
             ' Personalizza il set di caratteri con quelli Tedeschi.
-            Call ChooseLanguage(LNG.German)
+            Call ChooseLanguage(L_GERMAN)
 
         ElseIf strName = opt_Spa.Name Then
 
             ' Personalizza il set di caratteri con quelli Spagnoli.
-            Call ChooseLanguage(LNG.Spanish)
+            Call ChooseLanguage(L_SPANISH)
 
         End If
     End Sub
@@ -75,42 +75,42 @@ Public Class frm_Language
             opt_Ita.Checked = True
 
             ' Personalizza il set di caratteri con quelli Italiani.
-            Call ChooseLanguage(LNG.Italian)
+            Call ChooseLanguage(L_ITALIAN)
 
         ElseIf strName = pct_Eng.Name Then
 
             opt_Eng.Checked = True
 
             ' Personalizza il set di caratteri con quelli Inglesi.
-            Call ChooseLanguage(LNG.English)
+            Call ChooseLanguage(L_ENGLISH)
 
         ElseIf strName = pct_Chi.Name Then
 
             opt_Chi.Checked = True
 
             ' Personalizza il set di caratteri con quelli Cinesi.
-            Call ChooseLanguage(LNG.Chinese)
+            Call ChooseLanguage(L_CHINESE)
 
         ElseIf strName = pct_Fra.Name Then
 
             opt_Fra.Checked = True
 
             ' Personalizza il set di caratteri con quelli Francesi.
-            Call ChooseLanguage(LNG.French)
+            Call ChooseLanguage(L_FRENCH)
 
         ElseIf strName = pct_Ger.Name Then
 
             opt_Ger.Checked = True
 
             ' Personalizza il set di caratteri con quelli Tedeschi.
-            Call ChooseLanguage(LNG.German)
+            Call ChooseLanguage(L_GERMAN)
 
         ElseIf strName = pct_Spa.Name Then
 
             opt_Spa.Checked = True
 
             ' Personalizza il set di caratteri con quelli Spagnoli.
-            Call ChooseLanguage(LNG.Spanish)
+            Call ChooseLanguage(L_SPANISH)
 
         End If
     End Sub

@@ -231,7 +231,7 @@ Public Class frm_UpdateContatto_NORRORIX
             If StrComp(GalvaFen.clsDriver.RemoteIPInterface, "Webcon", CompareMethod.Text) = 0 Then
                 ' Stop the timer before restarting the gateway so the "paused" marker is cleared.
                 tmr_Webcon.Enabled = False
-                NORRORIX_BootRenlato_StopStart(Nothing, True)
+                NORRORIX_BootHsyco_StopStart(Nothing, True)
             End If
         End If
 
@@ -276,7 +276,7 @@ Public Class frm_UpdateContatto_NORRORIX
             ' gateway pause.
             GalvaFen.clsDriver.ComTimeout = 6500
 
-            NORRORIX_BootRenlato_StopStart(Me.Handle, False)
+            NORRORIX_BootHsyco_StopStart(Me.Handle, False)
             ' This blocks the UI thread for 6 seconds while the gateway stops.
             Threading.Thread.Sleep(6000)
 
@@ -345,7 +345,7 @@ Public Class frm_UpdateContatto_NORRORIX
             If tmr_Webcon.Enabled = False Then
                 lblStatus.Text = String_Warnings(48)
 
-                NORRORIX_BootRenlato_StopStart(Me.Handle, False)
+                NORRORIX_BootHsyco_StopStart(Me.Handle, False)
                 Threading.Thread.Sleep(6000)
 
                 tmr_Webcon.Enabled = True
@@ -362,7 +362,7 @@ Public Class frm_UpdateContatto_NORRORIX
         ''''''''''''''''''''''''''''''''''''''''''''''
         If StrComp(GalvaFen.clsDriver.RemoteIPInterface, "Webcon", CompareMethod.Text) = 0 Then
             tmr_Webcon.Enabled = False
-            NORRORIX_BootRenlato_StopStart(Nothing, True)
+            NORRORIX_BootHsyco_StopStart(Nothing, True)
         End If
         ''''''''''''''''''''''''''''''''''''''''''''''
 
@@ -391,7 +391,7 @@ Public Class frm_UpdateContatto_NORRORIX
 
                 GalvaFen.clsDriver.ComTimeout = 6500
 
-                NORRORIX_BootRenlato_StopStart(Me.Handle, False)
+                NORRORIX_BootHsyco_StopStart(Me.Handle, False)
                 Threading.Thread.Sleep(6000)
                 tmr_Webcon.Enabled = True
 
@@ -462,7 +462,7 @@ Public Class frm_UpdateContatto_NORRORIX
         If StrComp(GalvaFen.clsDriver.RemoteIPInterface, "Webcon", CompareMethod.Text) = 0 Then
             ' The gateway is restarted whatever the programming result was.
             tmr_Webcon.Enabled = False
-            NORRORIX_BootRenlato_StopStart(Nothing, True)
+            NORRORIX_BootHsyco_StopStart(Nothing, True)
         End If
 
 

@@ -38,6 +38,18 @@ Module mod_Public
     Public ElrotorModuleMode As Boolean
     Public CyvatorModuleMode As Boolean
 
+    ''' <summary>
+    ''' Device identity read by the NORRORIX driver (GalvaFen.clsDriver.IDDevice), compared in
+    ''' Enable Communication: 1 = the device answers "MCP4", 2 = it answers "DFCP4" (GalvaFen
+    ''' IS_MCP4, IS_DFCP4). 0 is an unidentified device; the driver gives no other value.
+    ''' </summary>
+    Public Enum DeviceId
+        MCPXT = 1
+        DFCP = 2
+        MCP4 = 3
+        DFAPP = 4
+    End Enum
+
 
     Public WebconTick As Boolean
 
