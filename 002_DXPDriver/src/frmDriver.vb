@@ -693,7 +693,7 @@ e1:
                         TxLen = TxWRFlash()
 
                     Case 67 'TxSpy for debug
-                        RxLen = TxSpy()
+                        TxLen = TxSpy()
 
                     Case 88, 89 ' X
                         TxLen = TxDXPP()
@@ -910,7 +910,7 @@ CType(ex.Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatu
     ''' DXPData is 3 for DFTS/DFCP/DFPRO/DFWEB and 2 otherwise. MsgComplete reads it to choose the
     ''' frame rule.
     ''' </summary>
-    Private Sub optInterface_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
+    Friend Sub optInterface_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
                                    Handles optDFRS.Click, optDFTS.Click, optDFUSB.Click, optDFWEB.Click, optDFH.Click, optWEBCON.Click, _
                                             optDFAPP.Click, optDFCP.Click, optDFPRO.Click
         Dim r As RadioButton
