@@ -688,9 +688,11 @@ SP_EndofCMBValidation:
                             Dim Data(2047) As Byte
                             Dim Available As Integer
                             Dim i As Integer
+                            Dim Total As Integer = 0
 
                             Do
-                                Available = dataStream.Read(Data, 0, Data.Length)
+                                Available = dataStream.Read(Data, Total, Data.Length - Total)
+                                Total = Total + Available
                             Loop While Available <> 0
 
                             For i = 0 To UBound(Data) - 1
@@ -722,9 +724,10 @@ SP_EndofCMBValidation:
                             End If
 
 
-                            RxBuffer = System.Convert.FromBase64String(SourceString)
+                            Dim Decoded() As Byte = System.Convert.FromBase64String(SourceString)
+                            Array.Copy(Decoded, 0, RxBuffer, RxLen, Decoded.Length)
 
-                            RxLen = RxLen + RxBuffer.Length
+                            RxLen = RxLen + Decoded.Length
                             If LenAnswer = 32767 Then
                                 If RxLen < 3 Then Return  'wait for header
                                 LenAnswer = RxBuffer(2) + 5        'add header and terminator characters to length answer

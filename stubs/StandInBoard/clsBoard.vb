@@ -15,7 +15,7 @@ Public Class clsBoard
     Public CoMajor As Byte = 1, CoMinor As Byte = 0 'co-processor firmware
     Public FwMajor As Byte = 1, FwMinor As Byte = 0 'main firmware
     Public Password As String = ""
-    Public DXPKind As String = ""               '"" NORRORIX board; DFRS DFUSB DFAPP (direct) DFTS DFCP DFPRO DFWEB (DXP+)
+    Public DXPKind As String = ""               '"" NORRORIX board; DFRS DFUSB DFAPP (direct) DFTS DFCP DFPRO DFWEB (DXP+); DFH WEBCON (wrapped, gateway)
     Public DXPVersion As Byte = &H10
     Public ActCode As UInteger = &H55AA3CC3UI   'boot activation code
     Public RstCode As UInteger = &HAA55C33CUI   'reset code
@@ -83,6 +83,10 @@ Public Class clsBoard
     Public Function Answer(ByVal f() As Byte) As Byte()
         SyncLock Me
             If DXPKind = "" Then Return AnswerNORRORIX(f)
+            If DXPKind = "DFH" Or DXPKind = "WEBCON" Then   'through the gateway: NORRORIX frames
+                If f.Length >= 7 AndAlso f(2) + 5 = f.Length AndAlso f(3) = f(1) AndAlso NChk(f, f.Length) Then Return AnswerWrapped(f)
+                Return AnswerNORRORIX(f)
+            End If
             Return AnswerDXP(f)
         End SyncLock
     End Function
@@ -235,6 +239,24 @@ Public Class clsBoard
     End Function
 
     ''''''''''''''''''''''''''''''''' DXP '''''''''''''''''''''''''''''''''
+    ' NORRORIX-wrapped DXP request (DFH, WEBCON): [0][code][len][code][payload][check high][check low].
+    ' The DXP frame inside is answered as on a direct link (DXP+ for X/Y/U/_), its answer wrapped
+    ' the same way: [0][code][len][answer code][payload][check high][check low].
+    Private Function AnswerWrapped(ByVal f() As Byte) As Byte()
+        Dim c As Byte = f(3), n As Integer = f.Length - 6, d() As Byte, r() As Byte, s As Integer = 0
+        If IsDXPP(c) Then
+            d = New Byte(n + 3) {} : d(2) = CByte(n And &HFF) : Array.Copy(f, 4, d, 3, n)
+        Else
+            d = New Byte(6) {} : Array.Copy(f, 4, d, 2, Math.Min(4, n))
+        End If
+        d(1) = c
+        For i As Integer = 0 To d.Length - 2 : s += d(i) : Next
+        d(d.Length - 1) = CByte(s And &HFF)
+        r = AnswerDXP(d)
+        Dim w(r.Length - If(IsDXPP(c), 4, 3)) As Byte
+        w(0) = r(1) : Array.Copy(r, If(IsDXPP(c), 3, 2), w, 1, w.Length - 1)
+        Return NReply(f, w)
+    End Function
     Private Function AnswerDXP(ByVal f() As Byte) As Byte()
         Dim bPlus As Boolean = IsDXPP(f(1)) OrElse (IsPlus() AndAlso f.Length <> 7)
         If Not DChk(f, f.Length) Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
@@ -354,6 +376,8 @@ Public Class clsBoard
             Case "DFCP" : Return &H7F
             Case "DFPRO" : Return &H8F
             Case "DFWEB" : Return &HDF
+            Case "DFH" : Return &HE0
+            Case "WEBCON" : Return &H7F
         End Select
         Return 0
     End Function

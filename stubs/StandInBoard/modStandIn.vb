@@ -2,7 +2,8 @@
 ' STAND-IN BOARD: stands in for a board (a device), not real firmware. It listens on 127.0.0.1 for
 ' the drivers' TCP mode and plays the one board chosen on the command line:
 '   mono StandInBoard.exe --port 5599 --family pic24 --id 19 --addr 0 --ident MCP4 --s MCP4 --ver 1.0 --fw 1.0
-'   --port N         TCP port on 127.0.0.1 (required)
+'   --port N         TCP port on 127.0.0.1 (this or --webcon required)
+'   --webcon N       HTTPS port on 127.0.0.1: the stand-in gateway (modWebcon.vb) in front of the board
 '   --family F       dspic30 | pic24 (24-bit words) | pic18 (bytes) | pic16 (14-bit words) | pic32 (4 KB pages)
 '   --id N           module ID (decimal, or hex as 0x.. / &H..)
 '   --addr N         bus address (Contatto / DXP bus module)
@@ -10,7 +11,8 @@
 '   --s TEXT         8 characters of the 's' answer
 '   --ver MA.MI      co-processor firmware;  --fw MA.MI  main (module) firmware
 '   --password TEXT  password the board asks for (none by default)
-'   --dxp KIND       DXP interface instead of NORRORIX: DFRS DFUSB DFAPP (direct) DFTS DFCP DFPRO DFWEB (DXP+)
+'   --dxp KIND       DXP interface instead of NORRORIX: DFRS DFUSB DFAPP (direct) DFTS DFCP DFPRO DFWEB (DXP+),
+'                    DFH WEBCON (NORRORIX-wrapped, behind --webcon)
 '   --dxpver MA.MI   interface version for Whois
 '   --act HEX --rst HEX  boot activation / reset codes (defaults: NORRORIX 55AA3CC3/AA55C33C,
 '                    DXP 333355AA/AA5555AA, DFPRO AA5555AA/55AAAA55)
@@ -23,12 +25,13 @@ Public Module modStandIn
     Public Board As New clsBoard
 
     Function Main(ByVal args() As String) As Integer
-        Dim iPort As Integer = 0, sAct As String = "", sRst As String = ""
+        Dim iPort As Integer = 0, iWebcon As Integer = 0, sAct As String = "", sRst As String = ""
         Dim i As Integer = 0
         Do While i < args.Length
             Dim sVal As String = If(i + 1 < args.Length, args(i + 1), "")
             Select Case args(i).ToLower
                 Case "--port" : iPort = CInt(Num(sVal))
+                Case "--webcon" : iWebcon = CInt(Num(sVal))
                 Case "--family" : Board.Family = sVal.ToLower
                 Case "--id" : Board.ModuleID = CByte(Num(sVal))
                 Case "--addr" : Board.BusAddress = CByte(Num(sVal))
@@ -48,7 +51,7 @@ Public Module modStandIn
             End Select
             i += 2
         Loop
-        If iPort <= 0 Then Console.Error.WriteLine("StandInBoard: --port N is required") : Return 2
+        If iPort <= 0 And iWebcon <= 0 Then Console.Error.WriteLine("StandInBoard: --port N or --webcon N is required") : Return 2
         If Board.DXPKind = "DFPRO" Then
             Board.ActCode = &HAA5555AAUI : Board.RstCode = &H55AAAA55UI
         ElseIf Board.DXPKind <> "" Then
@@ -57,8 +60,9 @@ Public Module modStandIn
         If sAct <> "" Then Board.ActCode = CUInt(Num("0x" & sAct.Replace("0x", "")))
         If sRst <> "" Then Board.RstCode = CUInt(Num("0x" & sRst.Replace("0x", "")))
         Board.Setup()
-        Listen(Board, iPort)
-        Console.WriteLine("StandInBoard (a stand-in device) on 127.0.0.1:" & iPort & ": " &
+        If iPort > 0 Then Listen(Board, iPort)
+        If iWebcon > 0 Then ListenWebcon(Board, iWebcon) : iPort = iWebcon
+        Console.WriteLine("StandInBoard (a stand-in device) on " & If(iWebcon > 0, "https://localhost:", "127.0.0.1:") & iPort & ": " &
                           If(Board.DXPKind = "", "NORRORIX", Board.DXPKind) & " " & Board.Family & " ID " & Board.ModuleID)
         Threading.Thread.Sleep(Threading.Timeout.Infinite)
         Return 0
