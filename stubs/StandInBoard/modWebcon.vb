@@ -4,7 +4,7 @@
 ' takes the frame from the raw query "?password&IOserver&base64", hands it to the stand-in board
 ' (clsBoard.Answer) and answers the board's frame in base64. A stop polling frame ('@' 1) stops the
 ' polling for PollWatchdog seconds (each stop renews it), a start frame ('@' 2) starts it again.
-' The certificate comes from webcon-cert.sh (cert/localhost.pfx).
+' The certificate comes from webcon-cert.sh (~/.config/standin-webcon/localhost.pfx).
 '   mono StandInBoard.exe --webcon 8443 --family dspic30 ...      (board options as for --port)
 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 Imports System.IO
@@ -37,16 +37,11 @@ Public Module modWebcon
         t.IsBackground = True : t.Start()
         Return lsn
     End Function
-    ' cert/localhost.pfx beside the project, looked for upwards from this program's folder
+    ' localhost.pfx, made by webcon-cert.sh in ~/.config/standin-webcon
     Public Function CertFile() As String
-        Dim d As String = AppDomain.CurrentDomain.BaseDirectory
-        Do While d IsNot Nothing
-            For Each s As String In {Path.Combine(d, "cert", "localhost.pfx"), Path.Combine(d, "stubs", "StandInBoard", "cert", "localhost.pfx")}
-                If File.Exists(s) Then Return s
-            Next
-            d = Path.GetDirectoryName(d.TrimEnd(Path.DirectorySeparatorChar))
-        Loop
-        Throw New FileNotFoundException("cert/localhost.pfx: run stubs/StandInBoard/webcon-cert.sh")
+        Dim s As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "standin-webcon", "localhost.pfx")
+        If Not File.Exists(s) Then Throw New FileNotFoundException(s & ": run stubs/StandInBoard/webcon-cert.sh")
+        Return s
     End Function
     ''''''''''''''''''''''''''''''''''''''''''
     ' One connection: GET requests (kept alive), one frame each

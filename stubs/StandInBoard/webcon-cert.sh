@@ -1,10 +1,12 @@
 #!/bin/sh
 # Certificate for the stand-in Webcon gateway (StandInBoard --webcon): a local CA, and a certificate
-# for "localhost" signed by it, in stubs/StandInBoard/cert/. The CA goes into Mono's user store
-# (cert-sync --user), so the drivers' own certificate check (no policy errors) accepts the stand-in.
-# Mono matches the host name against DNS names only: localhost and 127.0.0.1 are both DNS names here.
+# for "localhost" signed by it, made once per user in ~/.config/standin-webcon (every checkout uses
+# the same). The CA goes into Mono's user store (cert-sync --user; this replaces that store's list,
+# the system list stays), so the drivers' own certificate check (no policy errors) accepts the
+# stand-in. Mono matches the host name against DNS names only: localhost and 127.0.0.1 are DNS names here.
 set -e
-cd "$(dirname "$0")" && mkdir -p cert && cd cert
+d="${XDG_CONFIG_HOME:-$HOME/.config}/standin-webcon"
+mkdir -p "$d" && cd "$d"
 if [ ! -f localhost.pfx ]; then
   openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=StandIn Webcon CA" \
     -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" \
