@@ -10,6 +10,24 @@ Public Class WebconTests
     Private Shared Function Ctl(f As Form, sName As String) As Control
         Return f.Controls.Find(sName, True)(0)
     End Function
+    ' Ticks cb; a message box that the connection raises (e.g. a refused certificate) is closed and
+    ' fails the test instead of blocking the run
+    Private Shared Sub Tick(cb As CheckBox)
+        Dim sMsg As String = Nothing
+        Using t As New Timer With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms
+                                       If f.GetType().Name = "MessageBoxForm" Then
+                                           sMsg = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
+                                           f.Close() : Exit For
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            cb.Checked = True
+        End Using
+        Assert.Null(sMsg)
+    End Sub
     ' The board behind the stand-in gateway, on a free 127.0.0.1 port
     Private Shared Function Gateway(b As clsBoard, ByRef iPort As Integer) As Net.Sockets.TcpListener
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -24,9 +42,10 @@ Public Class WebconTests
         Dim l = Gateway(New clsBoard With {.Family = "dspic30", .ModuleID = 1, .IdentText = "DFCP", .SText = "DFCP"}, iPort)
         Try
             GalvaFen.clsDriver.Initialize() : GalvaFen.clsDriver.ComTimeout = 3000
+            GalvaFen.clsDriver.RemoteIPEnabled = False      ' the interface is chosen off line
             CType(Ctl(d, "rbtWebcon"), RadioButton).Checked = True
             Ctl(d, "txtServerName").Text = "localhost:" & iPort
-            CType(Ctl(d, "chkServerName"), CheckBox).Checked = True
+            Tick(CType(Ctl(d, "chkServerName"), CheckBox))
             Assert.Equal("DFCP", Ctl(d, "lblID").Text)
             Assert.True(GalvaFen.clsDriver.WebconStatus)
         Finally
@@ -42,9 +61,10 @@ Public Class WebconTests
         Dim l = Gateway(New clsBoard With {.DXPKind = "DFH", .DXPVersion = &H12, .Family = "pic16", .ModuleID = &H41, .BusAddress = 5}, iPort)
         Try
             DXPDriver.clsDriver.Initialize() : DXPDriver.clsDriver.ComTimeout = 3000
+            DXPDriver.clsDriver.RemoteIPEnabled = False
             CType(Ctl(d, "optDFH"), RadioButton).PerformClick()
             Ctl(d, "txtServerName").Text = "localhost:" & iPort
-            CType(Ctl(d, "chkServerName"), CheckBox).Checked = True
+            Tick(CType(Ctl(d, "chkServerName"), CheckBox))
             Assert.Equal("DFH - Ver. 1.2", Ctl(d, "lblInterface").Text)
             Assert.True(DXPDriver.clsDriver.WebconStatus)
         Finally
