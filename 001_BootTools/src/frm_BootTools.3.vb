@@ -83,8 +83,7 @@ Partial Public Class frm_BootTools
     End Sub
 
     ''' <summary>
-    ''' Selects Domino module 0 with a single PIC. PicPointerArray is not reset here, so it must
-    ''' already be 0, because only index 0 exists.
+    ''' Selects Domino module 0 with its PICs and the first of them.
     ''' </summary>
     Private Sub SelectFirstDominoMod()
         Dim ModelFound As Boolean
@@ -92,20 +91,19 @@ Partial Public Class frm_BootTools
 
         ' Select first module available
         SelectedMod.PIC_Structure = Nothing
-        ReDim SelectedMod.PIC_Structure(0)
+        ReDim SelectedMod.PIC_Structure(UBound(Domino_Structure.Module_Structure(0).PIC_Name))
+        PicPointerArray = 0
         SelectedMod.Module_Structure = Domino_Structure.Module_Structure(0)
-        ' The outer loop runs over PIC_Structure, so the first match in PIC_Structure order wins,
-        ' not the first name in the module's PIC_Name list. If nothing matches, element 0 keeps
-        ' its default value.
+        ' Element j gets the PIC named by PIC_Name(j). If nothing matches, it keeps its default
+        ' value.
         For i = 0 To UBound(Domino_Structure.PIC_Structure)
             For j = 0 To UBound(Domino_Structure.Module_Structure(0).PIC_Name)
                 If StrComp(Domino_Structure.Module_Structure(0).PIC_Name(j), Domino_Structure.PIC_Structure(i).PIC_Name, CompareMethod.Text) = 0 Then
-                    SelectedMod.PIC_Structure(0) = Domino_Structure.PIC_Structure(i)
+                    SelectedMod.PIC_Structure(j) = Domino_Structure.PIC_Structure(i)
                     ModelFound = True
                     Exit For    ' Found the good module no need to continue
                 End If
             Next
-            If ModelFound Then Exit For   ' No need to continue 
         Next
 
         CalcCheckFlashForPIC16F87x()
@@ -260,10 +258,10 @@ Partial Public Class frm_BootTools
         UpdateGridFlash()
 
         FirstAddEEprom = 0
-        vsb_GridEEprom.Value() = 0
         ' Each row holds 16 bytes. Example: Eeprom_Size 256 gives (256 - 16) / 16 = 15. A chip
         ' without EEPROM gives -1.
         vsb_GridEEprom.Maximum = ((SelectedMod.PIC_Structure(PicPointerArray).Eeprom_Size - 16) / 16)
+        vsb_GridEEprom.Value() = 0
         UpdateGridEEPROM()
 
         FirstAddFuse = 0

@@ -99,7 +99,7 @@ Partial Public Class frm_BootTools
                     'S BUS
                     If SelectedMod.Module_Structure.Module_ID > 1 Then
                         'Module_ID decoded in dipswitch
-                        Dim ModuleID As UInt16 = SelectedMod.Module_Structure.Module_ID << 8
+                        Dim ModuleID As UInt16 = CUShort(SelectedMod.Module_Structure.Module_ID) << 8
                         ' Module ID goes in the high byte, and its two nibbles are swapped into
                         ' the low byte; the 13-bit mask then clears bits 13 to 15. Example:
                         ' Module_ID &H25 gives ModuleID &H2500, then &H2500 Or &H50 Or &H2 =

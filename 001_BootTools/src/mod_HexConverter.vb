@@ -610,7 +610,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             ' A zero-length record gives an upper bound of -1 and writes nothing.
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -855,7 +855,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
                                 Buffer = CByte("&H" & Mid(FileString(ArrayCount), 10 + 2 * Index1, 2))
@@ -961,7 +961,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
 
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -1216,6 +1216,7 @@ Module mod_HexConverter
                                         FlashMemory = FlashMemoryMirror
                                         EepromMemory = EepromMemoryMirror
                                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                                        Return False
                                     Else
                                         Return True
                                     End If
@@ -1227,6 +1228,7 @@ Module mod_HexConverter
                         FlashMemory = FlashMemoryMirror
                         EepromMemory = EepromMemoryMirror
                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                        Return False
                     End If
 
 
@@ -1248,6 +1250,7 @@ Module mod_HexConverter
                             FlashMemory = FlashMemoryMirror
                             EepromMemory = EepromMemoryMirror
                             MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                            Return False
                         End If
                     End If
 

@@ -1,0 +1,213 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.CompilerServices
+Imports BootTools
+Imports Xunit
+
+''' <summary>
+''' File > Open, New, the recent files and the memory grids, through the main window's own menu
+''' items. A timer answers the open dialog with a file of data\ (or cancels it) and closes each
+''' message box, keeping its text.
+''' </summary>
+Public Class HexFileTests
+
+    Private Const Flags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly Messages As New List(Of String)
+    Private Shared FileToOpen As String
+
+    Private Shared Function Data(ByVal Name As String, <CallerFilePath> Optional ByVal Src As String = "") As String
+        Return Path.Combine(Path.GetDirectoryName(Src), "data", Name)
+    End Function
+
+    Private Shared Function Main() As frm_BootTools
+        Dim f = BootTools.My.MyProject.Forms.frm_BootTools
+        If Not f.Visible Then f.Show()
+        Return f
+    End Function
+
+    ''' <summary>Runs Act while the timer answers the dialogs it opens.</summary>
+    Private Shared Sub Answer(ByVal Act As Action)
+        Messages.Clear()
+        Using t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, AddressOf Answer_Tick
+            t.Start()
+            Act()
+        End Using
+    End Sub
+
+    Private Shared Sub Answer_Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Flags).GetValue(f)))
+                f.Close()
+                Exit For
+            ElseIf f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
+                Dim dlg = Main().dlg_OpenFile
+                If FileToOpen Is Nothing Then
+                    CType(GetType(FileDialog).GetField("cancelButton", Flags).GetValue(dlg), Button).PerformClick()
+                Else
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dlg), Control).Text = FileToOpen
+                    CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(dlg), Button).PerformClick()
+                End If
+                Exit For
+            End If
+        Next
+    End Sub
+
+    ''' <summary>File > Open... with Name chosen in the dialog (Nothing: Cancel).</summary>
+    Private Shared Sub OpenWithMenu(ByVal Name As String)
+        FileToOpen = If(Name Is Nothing, Nothing, Data(Name))
+        Answer(Sub() Main().smnu_Open.PerformClick())
+    End Sub
+
+    Private Shared Sub NewWithMenu()
+        Answer(Sub() Main().smnu_New.PerformClick())
+    End Sub
+
+    ''' <summary>Module > Domino > type > Name.</summary>
+    Private Shared Sub SelectDomino(ByVal Name As String)
+        For Each TypeItem As ToolStripMenuItem In Main().smnu_Domino.DropDownItems
+            For Each ModItem As ToolStripItem In TypeItem.DropDownItems
+                If ModItem.Text = Name Then
+                    Answer(Sub() ModItem.PerformClick())
+                    Return
+                End If
+            Next
+        Next
+        Throw New ArgumentException(Name)
+    End Sub
+
+    ''' <summary>The address box over the flash grid: Address typed, then Enter.</summary>
+    Private Shared Sub GoToAddress(ByVal Address As String)
+        Main().txt_Address.Text = Address
+        GetType(frm_BootTools).GetMethod("Txt_Address_KeyPress", Flags).Invoke(Main(), {Main().txt_Address, New KeyPressEventArgs(ChrW(Keys.Enter))})
+    End Sub
+
+    Private Shared Function Cell(ByVal Col As Integer, ByVal Row As Integer) As String
+        Return CStr(Main().dgv_FlashMemory.Item(Col, Row).Value)
+    End Function
+
+    Private Shared Function RowHeader(ByVal Row As Integer) As String
+        Return CStr(Main().dgv_FlashMemory.Rows(Row).HeaderCell.Value)
+    End Function
+
+    <Fact>
+    Public Sub OpenShowsTheFileInTheGrid()
+        NewWithMenu()
+        OpenWithMenu("df4i30.hex")
+        Assert.Empty(Messages)
+        Assert.True(File_Open)
+        Assert.EndsWith(" - " & Data("df4i30.hex"), Main().Text)
+        ' PIC16 words: bytes 8A 01 at byte 8 are word 4; the type-04 record leaves word 0 blank.
+        Assert.Equal("018A", Cell(4, 0))
+        Assert.Equal("3FFF", Cell(0, 0))
+        Assert.Equal("PIC16F872", Main().tss_PicSelected.Text)
+    End Sub
+
+    <Fact>
+    Public Sub EachFamilyShowsItsBytesAtTheirAddresses()
+        SelectDomino("DFTOUCH")             ' PIC18: byte addresses, type-04 upper word 0001
+        OpenWithMenu("DFTOUCH10.hex")
+        Assert.Empty(Messages)
+        GoToAddress("600")
+        Assert.Equal("00600", RowHeader(0))
+        Assert.Equal("2211", Cell(0, 0))
+
+        SelectDomino("DFCP4 MAIN CONTROLLER")   ' PIC24: 2 addresses and 4 bytes an instruction
+        OpenWithMenu("Dfcp410.hex")
+        Assert.Empty(Messages)
+        GoToAddress("1000")
+        Assert.Equal("01000", RowHeader(0))
+        Assert.Equal("030201", Cell(0, 0))
+        Assert.Equal("060504", Cell(1, 0))
+
+        SelectDomino("WEBS")                ' PIC32: 1D00_0000 is offset 0
+        OpenWithMenu("webs10.hex")
+        Assert.Empty(Messages)
+        GoToAddress("1D002000")
+        Assert.Equal("1D00_2000", RowHeader(0))
+        Assert.Equal("44332211", Cell(0, 0))
+        Assert.EndsWith(Data("webs10.hex"), Main().Text)
+    End Sub
+
+    <Fact>
+    Public Sub NewAfterTheSecondProcessorVariantSelectsTheFirstModule()
+        NewWithMenu()
+        OpenWithMenu("df4i80.hex")
+        Assert.Empty(Messages)
+        Assert.Equal("PIC16F886", Main().tss_PicSelected.Text)
+        Assert.Equal("018A", Cell(4, 0))
+        NewWithMenu()
+        Assert.False(File_Open)
+        Assert.Equal("PIC16F872", Main().tss_PicSelected.Text)
+        Assert.Equal("DF4I", Main().tss_ModuleSelected.Text)
+        Assert.Equal("3FFF", Cell(4, 0))
+    End Sub
+
+    <Fact>
+    Public Sub RecentFileIsKeptAcrossARestartAndOpens()
+        Dim Ini = Path.Combine(Application.StartupPath, "BootTools.ini")
+        Try
+            NewWithMenu()
+            OpenWithMenu("df4i30.hex")
+            Main().Close()                  ' writes BootTools.ini
+            NewWithMenu()                   ' a new main window reads it
+            Dim Item = Main().smnu_PathFile(Array.IndexOf(PathFileName, Data("df4i30.hex")))
+            Assert.True(Item.Available)
+            Assert.EndsWith("df4i30.hex", Item.Text)
+            Answer(Sub() Item.PerformClick())
+            Assert.Empty(Messages)
+            Assert.True(File_Open)
+            Assert.Equal("018A", Cell(4, 0))
+        Finally
+            File.Delete(Ini)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FwCodeInTheFileNamePicksTheProcessorVariant()
+        NewWithMenu()
+        Assert.True(CheckFwRevVsPicType("df4i3F.hex"))
+        Assert.Equal(0, PicPointerArray)
+        Assert.True(CheckFwRevVsPicType("DF4I80.HEX"))
+        Assert.Equal(1, PicPointerArray)
+        Assert.Equal("PIC16F886", Main().tss_PicSelected.Text)
+        Assert.False(CheckFwRevVsPicType("df4i40.hex"))     ' upper bounds are excluded
+        Assert.False(CheckFwRevVsPicType("df4i2F.hex"))
+    End Sub
+
+    <Fact>
+    Public Sub ParserReadsDataEndAndExtendedLinearRecordsAndRefusesSegmentRecords()
+        SelectDomino("DFTOUCH")
+        FullPath = Data("DFTOUCH11.hex")
+        Assert.True(OpenHexFileFlash())
+        Assert.Equal(New Byte() {&H11, &H22, &HFF}, {FlashMemory(&H600), FlashMemory(&H601), FlashMemory(&H602)})
+        Assert.Equal(New Byte() {&H3C, &HC3, &H55, &HAA}, {FlashMemory(&H1FFFC), FlashMemory(&H1FFFD), FlashMemory(&H1FFFE), FlashMemory(&H1FFFF)})
+        Assert.Equal(New Byte() {&HFF, &HFF}, {FlashMemory(0), FlashMemory(1)})      ' 04 records are not data
+        Assert.Equal(CByte(&HFF), FlashMemory(&H700))                            ' nothing after the 01 record
+
+        FullPath = Data("DFTOUCH12.hex")
+        Answer(Sub() Assert.False(OpenHexFileFlash()))
+        Assert.Equal({String_Errors(4)}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub WrongNameBadLineAndWrongIdAreRefusedWithTheirMessages()
+        NewWithMenu()
+        OpenWithMenu("DFTOUCH10.hex")
+        Assert.Equal({String_Errors(6) & vbCrLf & String_Errors(8) & "DFTOUCH10.hex" & vbCrLf & String_Errors(9) & "df4iXX.HEX"}, Messages)
+        OpenWithMenu("df4i32.hex")
+        Assert.Equal({String_Errors(2)}, Messages)
+        OpenWithMenu("df4i31.hex")
+        Assert.Equal({String_Errors(6)}, Messages)
+        Assert.False(File_Open)
+        Assert.DoesNotContain("df4i3", Main().Text)
+
+        SelectDomino("DFCP4 MAIN CONTROLLER")
+        OpenWithMenu("Dfcp411.hex")
+        Assert.Equal({String_Errors(6)}, Messages)
+        Assert.False(File_Open)
+        Assert.DoesNotContain("Dfcp411", Main().Text)
+    End Sub
+
+End Class
