@@ -417,7 +417,7 @@ Module mod_HexConverter
 
     ''' <summary>
     ''' Shows the open dialog, checks the file name against the selected module, then loads the
-    ''' file. On any rejection, the three memory images are restored from their mirrors before the
+    ''' file. On a cancel or any rejection, the three memory images are restored from their mirrors before the
     ''' message is shown.
     ''' </summary>
     Public Function OpenFile() As Boolean
@@ -462,6 +462,10 @@ Module mod_HexConverter
                     OpenFileStep2()
                 End If
 
+            Else
+                FlashMemory = FlashMemoryMirror
+                EepromMemory = EepromMemoryMirror
+                FuseMemory = FuseMemoryMirror
             End If
 
         End With

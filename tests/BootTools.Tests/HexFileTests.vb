@@ -131,6 +131,16 @@ Public Class HexFileTests
     End Sub
 
     <Fact>
+    Public Sub OpenThenCancelKeepsTheOpenFile()
+        NewWithMenu()
+        OpenWithMenu("df4i30.hex")
+        OpenWithMenu(Nothing)
+        Assert.True(File_Open)
+        Assert.EndsWith(Data("df4i30.hex"), Main().Text)
+        Assert.Equal(CByte(&H8A), FlashMemory(8))
+    End Sub
+
+    <Fact>
     Public Sub NewAfterTheSecondProcessorVariantSelectsTheFirstModule()
         NewWithMenu()
         OpenWithMenu("df4i80.hex")
