@@ -171,10 +171,9 @@ Module mod_PublicFunctions
                     If Not System.IO.Directory.Exists(PathName) Then 'Last HEX if fie not esist
                         PathName = Application.StartupPath
                     End If
-                ' The case value is rebuilt for every line, so only FAST_FILE_PATH followed by the
-                ' loaded count plus one matches; for example, after two files load, only
-                ' FAST_FILE_PATH3 is accepted.
-                Case STRING_FAST_FILE_PATH & str_FilePathIndex + 1
+                ' FAST_FILE_PATH1 to FAST_FILE_PATH4 each fill the next free slot, so a missing file
+                ' leaves no gap and drops none of the later ones.
+                Case STRING_FAST_FILE_PATH & "1" To STRING_FAST_FILE_PATH & CStr(UBound(PathFileName) + 1)
                     PathFileName(str_FilePathIndex) = str_Buffer(index_Ini).Remove(0, str_Buffer(index_Ini).IndexOfAny(chars) + 1)
                     ' A file that no longer exists is dropped and does not advance the counter.
                     If Not System.IO.File.Exists(PathFileName(str_FilePathIndex)) Then

@@ -175,6 +175,20 @@ Public Class HexFileTests
     End Sub
 
     <Fact>
+    Public Sub RecentListKeepsTheFilesAfterAMissingOne()
+        Dim Ini = Path.Combine(Application.StartupPath, "BootTools.ini")
+        Try
+            Main().Close()
+            File.WriteAllLines(Ini, {"FAST_FILE_PATH1=" & Data("gone30.hex"), "FAST_FILE_PATH2=" & Data("df4i30.hex"), "FAST_FILE_PATH3=" & Data("df4i80.hex")})
+            Main()
+            Assert.Equal({Data("df4i30.hex"), Data("df4i80.hex"), Nothing, Nothing}, PathFileName)
+            Assert.True(Main().smnu_PathFile(1).Available)
+        Finally
+            File.Delete(Ini)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FwCodeInTheFileNamePicksTheProcessorVariant()
         NewWithMenu()
         Assert.True(CheckFwRevVsPicType("df4i3F.hex"))
