@@ -347,6 +347,7 @@ Public Class clsDriver
                     frmDRV.rbtWebcon.Checked = True
                 Case Else
                     frmDRV.rbtWebcon.Checked = False
+                    frmDRV.rbtOther.Checked = True
             End Select
         End Set
     End Property
@@ -434,6 +435,7 @@ Public Class clsDriver
         End Get
         Set(ByVal Value As String)
             frmDRV.txtAddress.Text = Value
+            Address = CByte(Val(Value))
         End Set
     End Property
     Public Shared Property ComSettings() As String
