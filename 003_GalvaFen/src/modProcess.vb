@@ -84,7 +84,9 @@ Module modProcess
         QHeader(DRV_ERASEFLASH, 1) : TxBuffer(3) = CByte(iMode And &HFF) : TxChecksum(3)
     End Sub
     Public Sub QEraseFLASHBlock(ByVal iMode As Integer, ByVal lAdd As Integer)
-        QHeader(DRV_ERASEFLASHBLOCK, 4) : QAddress(lAdd, iMode) : TxChecksum(6)
+        QHeader(DRV_ERASEFLASHBLOCK, 4) : TxBuffer(3) = CByte(iMode And &HFF)
+        TxBuffer(4) = CByte((lAdd >> 16) And &HFF) : TxBuffer(5) = CByte((lAdd >> 8) And &HFF)
+        TxBuffer(6) = CByte(lAdd And &HFF) : TxChecksum(6)
     End Sub
     Public Sub QProgramFLASH(ByVal iLen As Integer)
         QWrite(DRV_PROGRAMFLASH, FLASHAddress, FLASH, iLen, 0)
