@@ -144,6 +144,7 @@ Public Class Frm_UpdateDsPic_NORRORIX
         End If
 
         FwRevString = Nothing
+        NORRORIX_ID_Request_dsPIC(Me.Handle)
 
         SetLock(Me.Handle)
         ' On Webcon a password is asked only when WebconStatus is True. The RemoteIPEnabled branch

@@ -451,6 +451,7 @@ Public Class clsDriver
         End Get
         Set(ByVal Value As String)
             Dim i, j As Integer
+            If frmDRV.chkIP.Checked = True Then Exit Property 'no COM setting on an IP link (Get gives "")
             If Value <> "" Then
                 For i = 0 To frmDRV.cmbBaud.Items.Count - 1
                     If frmDRV.cmbBaud.Items(i).ToString = Right(Value, Len(Value) - InStr(Value, ":")) Then
