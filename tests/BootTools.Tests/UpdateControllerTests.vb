@@ -134,4 +134,44 @@ Public Class UpdateControllerTests
             w.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub PIC24FProgramWritesTheFileIntoTheBoard()
+        Using b As New Board("--log --family pic24 --id 0x7F --ident DFCP4 --s DFCP4 --ver 1.0 --fw 1.0")
+            StartProgram(Main().smnu_Domino, "DFCP4 MAIN CONTROLLER", "Dfcp415.hex", b.Port)
+            Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC24F_NORRORIX
+            w.btnId.PerformClick()
+            Assert.Equal("DFCP4 MAIN CONTROLLER" & String_LMsg(3) & "1.0", w.lblStatus.Text)
+            w.btnActivate.PerformClick()
+            Assert.Equal(String_Warnings(18), w.lblStatus.Text)
+            w.btnProgram.PerformClick()
+            Assert.Empty(Messages)
+            Assert.True(GalvaFen.clsDriver.PortOpen)
+            ' PC 0x1000: instructions 0x332211 and 0x665544; PC 0x557F8: the validation words
+            Assert.Equal(New Byte() {0, &H33, &H22, &H11, 0, &H66, &H55, &H44}, ReadBack("m"c, &H1000, 8))
+            Assert.Equal(New Byte() {0, 0, &HAA, &H55, 0, 0, &HC3, &H3C}, ReadBack("m"c, &H557F8, 8))
+            Assert.EndsWith("(New FW Ver. 1.0)" & String_Warnings(43), LastLogLine().Split("*"c)(0).Trim())
+            w.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PIC32ProgramWritesTheFileIntoTheBoard()
+        Using b As New Board("--log --family pic32 --id 0xDF --ident WEBS --s WEBS --ver 1.0 --fw 1.0")
+            StartProgram(Main().smnu_Domino, "WEBS", "webs15.hex", b.Port)
+            Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC32_NORRORIX
+            w.btnId.PerformClick()
+            Assert.Equal("FW Version: 1.0  -  IP Address: 10.0.0.2", w.lblStatus.Text)
+            w.btnActivate.PerformClick()
+            Assert.Equal(String_Warnings(18), w.lblStatus.Text)
+            w.btnProgram.PerformClick()
+            Assert.Empty(Messages)
+            Assert.True(GalvaFen.clsDriver.PortOpen)
+            ' offset 0x2000: the 16 bytes of the file; offset 0x7FFF0: the validation words
+            Assert.Equal(Enumerable.Range(&H11, 16).Select(Function(x) CByte(x)).ToArray(), ReadBack("M"c, &H2000, 16))
+            Assert.Equal(New Byte() {&H3C, &HC3, &H55, &HAA}, ReadBack("M"c, &H7FFF0, 4))
+            Assert.EndsWith("(New FW Ver. 1.0)" & String_Warnings(43), LastLogLine().Split("*"c)(0).Trim())
+            w.Close()
+        End Using
+    End Sub
 End Class
