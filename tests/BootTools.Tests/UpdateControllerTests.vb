@@ -19,7 +19,6 @@ Public Class UpdateControllerTests
     Private Class Board
         Implements IDisposable
         Public Port As Integer
-        Public Log As New Text.StringBuilder   ' the board's --log lines
         Private p As Process
         Public Sub New(ByVal sArgs As String)
             Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
@@ -31,15 +30,9 @@ Public Class UpdateControllerTests
             If Type.GetType("Mono.Runtime") IsNot Nothing Then sArgs = """" & sExe & """" & sArgs : sExe = "mono"
             p = Process.Start(New ProcessStartInfo(sExe, sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             p.StandardOutput.ReadLine()
-            Dim th As New Threading.Thread(Sub()
-                                               Dim s As String = p.StandardOutput.ReadLine()
-                                               Do Until s Is Nothing : SyncLock Log : Log.AppendLine(s) : End SyncLock : s = p.StandardOutput.ReadLine() : Loop
-                                           End Sub) With {.IsBackground = True}
-            th.Start()
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             p.Kill() : p.WaitForExit()
-            File.WriteAllText("/tmp/standin.log", Log.ToString())
         End Sub
     End Class
 
@@ -117,7 +110,7 @@ Public Class UpdateControllerTests
 
     <Fact>
     Public Sub DsPicProgramWritesTheFileIntoTheBoard()
-        Using b As New Board("--log --family dspic30 --id 0x7F --ident DFCP --s DFCP --ver 1.0 --fw 1.0")
+        Using b As New Board("--family dspic30 --id 0x7F --ident DFCP --s DFCP --ver 1.0 --fw 1.0")
             StartProgram(Main().smnu_Domino, "DFCP MAIN CONTROLLER", "dfcp15.hex", b.Port)
             Dim w = BootTools.My.MyProject.Forms.Frm_UpdateDsPic_NORRORIX
             w.btnId.PerformClick()
@@ -137,7 +130,7 @@ Public Class UpdateControllerTests
 
     <Fact>
     Public Sub PIC24FProgramWritesTheFileIntoTheBoard()
-        Using b As New Board("--log --family pic24 --id 0x7F --ident DFCP4 --s DFCP4 --ver 1.0 --fw 1.0")
+        Using b As New Board("--family pic24 --id 0x7F --ident DFCP4 --s DFCP4 --ver 1.0 --fw 1.0")
             StartProgram(Main().smnu_Domino, "DFCP4 MAIN CONTROLLER", "Dfcp415.hex", b.Port)
             Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC24F_NORRORIX
             w.btnId.PerformClick()
@@ -157,7 +150,7 @@ Public Class UpdateControllerTests
 
     <Fact>
     Public Sub PIC32ProgramWritesTheFileIntoTheBoard()
-        Using b As New Board("--log --family pic32 --id 0xDF --ident WEBS --s WEBS --ver 1.0 --fw 1.0")
+        Using b As New Board("--family pic32 --id 0xDF --ident WEBS --s WEBS --ver 1.0 --fw 1.0")
             StartProgram(Main().smnu_Domino, "WEBS", "webs15.hex", b.Port)
             Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC32_NORRORIX
             w.btnId.PerformClick()
@@ -171,6 +164,32 @@ Public Class UpdateControllerTests
             Assert.Equal(Enumerable.Range(&H11, 16).Select(Function(x) CByte(x)).ToArray(), ReadBack("M"c, &H2000, 16))
             Assert.Equal(New Byte() {&H3C, &HC3, &H55, &HAA}, ReadBack("M"c, &H7FFF0, 4))
             Assert.EndsWith("(New FW Ver. 1.0)" & String_Warnings(43), LastLogLine().Split("*"c)(0).Trim())
+            w.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DsPicActivateRefusesABoardWhoseVersionDoesNotMatchTheFile()
+        Using b As New Board("--family dspic30 --id 0x7F --ident DFCP --s DFCP --ver 0.5 --fw 0.5")
+            StartProgram(Main().smnu_Domino, "DFCP MAIN CONTROLLER", "dfcp15.hex", b.Port)
+            Dim w = BootTools.My.MyProject.Forms.Frm_UpdateDsPic_NORRORIX
+            McpDfcp_18F_FW_Rev = &H100 : McpDfcp_Main_FW_Rev = &H10      ' left by an earlier board
+            w.btnActivate.PerformClick()
+            Assert.Equal(String_Warnings(63), w.lblStatus.Text)
+            Assert.False(BootInProgress)
+            w.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PIC32ProgramRefusesAFileForAnotherBootArea()
+        Using b As New Board("--family pic32 --id 0xDF --ident WEBS --s WEBS --ver 1.0 --fw 1.0")
+            StartProgram(Main().smnu_Domino, "WEBS", "webs16.hex", b.Port)
+            Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC32_NORRORIX
+            w.btnActivate.PerformClick()
+            w.btnProgram.PerformClick()
+            Assert.Equal("Device mismatch.", w.lblStatus.Text)
+            Assert.Equal(New Byte() {&HFF, &HFF, &HFF, &HFF}, ReadBack("M"c, &H2000, 4))
             w.Close()
         End Using
     End Sub
