@@ -417,7 +417,7 @@ Module mod_HexConverter
 
     ''' <summary>
     ''' Shows the open dialog, checks the file name against the selected module, then loads the
-    ''' file. On any rejection, the three memory images are restored from their mirrors before the
+    ''' file. On a cancel or any rejection, the three memory images are restored from their mirrors before the
     ''' message is shown.
     ''' </summary>
     Public Function OpenFile() As Boolean
@@ -462,6 +462,10 @@ Module mod_HexConverter
                     OpenFileStep2()
                 End If
 
+            Else
+                FlashMemory = FlashMemoryMirror
+                EepromMemory = EepromMemoryMirror
+                FuseMemory = FuseMemoryMirror
             End If
 
         End With
@@ -610,7 +614,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             ' A zero-length record gives an upper bound of -1 and writes nothing.
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -855,7 +859,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
                                 Buffer = CByte("&H" & Mid(FileString(ArrayCount), 10 + 2 * Index1, 2))
@@ -961,7 +965,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
 
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -1216,6 +1220,7 @@ Module mod_HexConverter
                                         FlashMemory = FlashMemoryMirror
                                         EepromMemory = EepromMemoryMirror
                                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                                        Return False
                                     Else
                                         Return True
                                     End If
@@ -1227,6 +1232,7 @@ Module mod_HexConverter
                         FlashMemory = FlashMemoryMirror
                         EepromMemory = EepromMemoryMirror
                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                        Return False
                     End If
 
 
@@ -1248,6 +1254,7 @@ Module mod_HexConverter
                             FlashMemory = FlashMemoryMirror
                             EepromMemory = EepromMemoryMirror
                             MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                            Return False
                         End If
                     End If
 
