@@ -155,9 +155,9 @@ Module mod_BootContatto_NORRORIX
                                     ' value in place.
                                     McpDfcp_18F_FW_Rev = CUShort((CUShort(Buffer_RX(3)) << 8)) + Buffer_RX(4)
                                     ' The returned ID puts the low nibbles of bytes 4 and 3 into
-                                    ' the high byte and leaves the low byte zero. For example,
-                                    ' bytes 3=&H12 and 4=&H34 give ((4*16)+2)*256 = &H4200.
-                                    Return ((Buffer_RX(4) And 15) * &H10 + (Buffer_RX(3) And 15)) * &H100
+                                    ' the high byte and ID_PHXT in the low byte. For example,
+                                    ' bytes 3=&H12 and 4=&H34 give ((4*16)+2)*256+1 = &H4201.
+                                    Return ((Buffer_RX(4) And 15) * &H10 + (Buffer_RX(3) And 15)) * &H100 + ID_PHXT
                                 Else
                                     If Retry = MAXRETRY Then
                                         .lblStatus.Text = String_Warnings(2)

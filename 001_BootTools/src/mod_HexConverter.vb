@@ -738,19 +738,19 @@ Module mod_HexConverter
                 End Select
             Next
             ' StopAdd is a word address here. It is rounded up to the last word of a 4-, 8- or
-            ' 32-word block, depending on PIC_Code. An exact multiple is left unchanged.
+            ' 32-word block, depending on PIC_Code. The last word of a block is left unchanged.
             If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                 If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H103 Then
-                    If (StopAdd Mod 4) > 0 Then
+                    If (StopAdd Mod 4) <> 3 Then
                         StopAdd = StopAdd + (4 - StopAdd Mod 4 - 1)
                     End If
                 ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code >= &H103 And SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H105 Then 'Small_FLASH
-                    If (StopAdd Mod 8) > 0 Then
+                    If (StopAdd Mod 8) <> 7 Then
                         StopAdd = StopAdd + (8 - StopAdd Mod 8 - 1)
                     End If
                 Else 'Medium_FLASH
                     ' Example with 32: &H105 Mod 32 = 5, so StopAdd becomes &H105 + 26 = &H11F.
-                    If (StopAdd Mod 32) > 0 Then
+                    If (StopAdd Mod 32) <> 31 Then
                         StopAdd = StopAdd + (32 - StopAdd Mod 32 - 1)
                     End If
                 End If

@@ -46,6 +46,7 @@ Public Class clsBoard
     End Sub
     Public Sub Setup()
         'Values derived from the configuration: PIC32 bridge RAM (version, IP), module MAC
+        EraseAll()      'erased as the family reads it (PIC16: &H3FFF words)
         PutMem(IRAM, &H410, New Byte() {FwMinor, FwMajor})
         PutMem(IRAM, &H41A, GetMem(IRAM, &H7FFF00, 4))
         IRAM(&H7FFFFF) = ModuleID
