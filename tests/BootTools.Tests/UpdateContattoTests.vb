@@ -75,17 +75,21 @@ Public Class UpdateContattoTests
         Dim p As Process = Process.Start(New ProcessStartInfo("mono", """" & Exe & """ --port " & BoardPort & " " & Board) With {
             .UseShellExecute = False, .RedirectStandardOutput = True})
         p.StandardOutput.ReadLine()
-        GalvaFen.clsDriver.frmDRV.ClosePort() : Main() : TestMode = False
-        For Each TypeItem As ToolStripMenuItem In Menu.DropDownItems
-            For Each ModItem As ToolStripItem In TypeItem.DropDownItems
-                If ModItem.Text = Name Then Answer(Sub() ModItem.PerformClick())
+        Try
+            GalvaFen.clsDriver.frmDRV.ClosePort() : Main() : TestMode = False
+            For Each TypeItem As ToolStripMenuItem In Menu.DropDownItems
+                For Each ModItem As ToolStripItem In TypeItem.DropDownItems
+                    If ModItem.Text = Name Then Answer(Sub() ModItem.PerformClick())
+                Next
             Next
-        Next
-        FileToOpen = Path.Combine(Src(), "data", HexFile)
-        Answer(Sub() Main().smnu_Open.PerformClick())
-        Assert.True(File_Open)
-        Answer(Sub() Main().smnu_ProgramComm.PerformClick())
-        Assert.True(GalvaFen.clsDriver.PortOpen)
+            FileToOpen = Path.Combine(Src(), "data", HexFile)
+            Answer(Sub() Main().smnu_Open.PerformClick())
+            Assert.True(File_Open)
+            Answer(Sub() Main().smnu_ProgramComm.PerformClick())
+            Assert.True(GalvaFen.clsDriver.PortOpen)
+        Catch
+            p.Kill() : Throw
+        End Try
         Return p
     End Function
 
@@ -119,7 +123,7 @@ Public Class UpdateContattoTests
     <Fact>
     Public Sub ProgramWritesThePIC16FieldModuleThroughTheBusFrames()
         ' MODCL (PIC16F876, ID &HF3) at bus address 5; the file's last word, 8, opens a new block
-        Dim p = OpenUpdate(Main().smnu_Contatto, "MODCL", "modcl13.hex", "--family pic16 --id 0xF3 --addr 5 --ident MODCL --ver 1.0 --fw 1.0")
+        Dim p = OpenUpdate(Main().smnu_Contatto, "MODCL", "modcl5C.hex", "--family pic16 --id 0xF3 --addr 5 --ident MODCL --ver 1.0 --fw 1.0")
         Dim Ui = BootTools.My.MyProject.Forms.frm_UpdateContatto_NORRORIX
         Try
             Ui.txtAddress.Text = "5"
@@ -145,7 +149,7 @@ Public Class UpdateContattoTests
 
     <Fact>
     Public Sub ProgramWritesTheDFTouch()
-        Dim p = OpenUpdate(Main().smnu_Domino, "DFTOUCH", "DFTOUCH13.hex", "--family pic18 --id 111 --ident DFTOUCH --ver 1.0 --fw 1.0")
+        Dim p = OpenUpdate(Main().smnu_Domino, "DFTOUCH", "DFTOUCH5C.hex", "--family pic18 --id 111 --ident DFTOUCH --ver 1.0 --fw 1.0")
         Dim Ui = BootTools.My.MyProject.Forms.frm_UpdateDomino_DXP
         Try
             Assert.Equal("DFTOUCH" & String_LMsg(3) & "1.0", Click(Ui.btnId))
@@ -167,7 +171,7 @@ Public Class UpdateContattoTests
     <Fact>
     Public Sub ActivateRefusesAnotherModuleOrNoAnswer()
         ' MODWRX selected, a module with ID &H12 at its address: ID and Activate refuse it
-        Dim p = OpenUpdate(Main().smnu_Contatto, "MODWRX", "MODWRX13.hex", "--family pic18 --id 0x12 --addr 1 --ident MODWRX --ver 1.0 --fw 1.0")
+        Dim p = OpenUpdate(Main().smnu_Contatto, "MODWRX", "MODWRX1C.hex", "--family pic18 --id 0x12 --addr 1 --ident MODWRX --ver 1.0 --fw 1.0")
         Dim Ui = BootTools.My.MyProject.Forms.frm_UpdateContatto_NORRORIX
         Try
             Assert.Equal(String_Errors(24) & "1", Click(Ui.btnId))
