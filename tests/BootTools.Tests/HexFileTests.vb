@@ -107,11 +107,18 @@ Public Class HexFileTests
     <Fact>
     Public Sub EachFamilyShowsItsBytesAtTheirAddresses()
         SelectDomino("DFTOUCH")             ' PIC18: byte addresses, type-04 upper word 0001
-        OpenWithMenu("DFTOUCH10.hex")
+        EndOfLineTestMode = True            ' /ENDOFLINETEST: EEPROM at F00000, fuses at 300000
+        Try
+            OpenWithMenu("DFTOUCH10.hex")
+        Finally
+            EndOfLineTestMode = False
+        End Try
         Assert.Empty(Messages)
         GoToAddress("600")
         Assert.Equal("00600", RowHeader(0))
         Assert.Equal("2211", Cell(0, 0))
+        Assert.Equal({"F00000", "DE", "AD"}, {Main().dgv_EEpromMemory.Rows(0).HeaderCell.Value, Main().dgv_EEpromMemory.Item(0, 0).Value, Main().dgv_EEpromMemory.Item(1, 0).Value})
+        Assert.Equal({"300000", "01"}, {Main().dgv_FuseMemory.Item(0, 0).Value, Main().dgv_FuseMemory.Item(1, 0).Value})
 
         SelectDomino("DFCP4 MAIN CONTROLLER")   ' PIC24: 2 addresses and 4 bytes an instruction
         OpenWithMenu("Dfcp410.hex")
