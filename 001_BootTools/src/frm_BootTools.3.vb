@@ -297,14 +297,16 @@ Partial Public Class frm_BootTools
             End If
         Next i
 
+        ' The images before the click are the ones a rejected file puts back.
+        FlashMemoryMirror = FlashMemory
+        EepromMemoryMirror = EepromMemory
+        FuseMemoryMirror = FuseMemory
 
         If FileNameTestON = True Then
             ' InStr returning 1 means the file name starts with Module_FileName, compared without
             ' case. The same text found later in the name does not count as a match.
             If InStr(FileName, SelectedMod.Module_Structure.Module_FileName, CompareMethod.Text) = 1 Then
                 If CheckFwRevVsPicType(FileName) = False Then
-                    ' These mirrors were saved by the last Smnu_Open_Click, so a rejected file
-                    ' puts back the memory held before that open.
                     FlashMemory = FlashMemoryMirror
                     EepromMemory = EepromMemoryMirror
                     FuseMemory = FuseMemoryMirror

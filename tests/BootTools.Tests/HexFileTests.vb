@@ -182,14 +182,19 @@ Public Class HexFileTests
     End Sub
 
     <Fact>
-    Public Sub RecentListKeepsTheFilesAfterAMissingOne()
+    Public Sub RecentListSkipsAMissingFileAndRefusesAWrongOne()
         Dim Ini = Path.Combine(Application.StartupPath, "BootTools.ini")
         Try
             Main().Close()
-            File.WriteAllLines(Ini, {"FAST_FILE_PATH1=" & Data("gone30.hex"), "FAST_FILE_PATH2=" & Data("df4i30.hex"), "FAST_FILE_PATH3=" & Data("df4i80.hex")})
+            File.WriteAllLines(Ini, {"FAST_FILE_PATH1=" & Data("gone30.hex"), "FAST_FILE_PATH2=" & Data("df4i31.hex"), "FAST_FILE_PATH3=" & Data("df4i30.hex")})
             Main()
-            Assert.Equal({Data("df4i30.hex"), Data("df4i80.hex"), Nothing, Nothing}, PathFileName)
+            Assert.Equal({Data("df4i31.hex"), Data("df4i30.hex"), Nothing, Nothing}, PathFileName)
             Assert.True(Main().smnu_PathFile(1).Available)
+            Answer(Sub() Main().smnu_PathFile(0).PerformClick())
+            Assert.Equal({String_Errors(6)}, Messages)
+            Assert.False(File_Open)
+            UpdateGridFlash()                   ' the image before the click is back
+            Assert.Equal("3FFF", Cell(4, 0))
         Finally
             File.Delete(Ini)
         End Try
