@@ -474,7 +474,7 @@ Module mod_HexConverter
     End Function
 
     ''' <summary>
-    ''' Loads flash and checks the IDs. In EndOfLineTestMode it also parses EEPROM and fuses, each
+    ''' Loads flash and checks the IDs. In EndOfLineTestMode it also parses EEPROM and fuses of an accepted file, each
     ''' of which rereads the same file.
     ''' </summary>
     Public Function OpenFileStep2() As Boolean
@@ -489,6 +489,8 @@ Module mod_HexConverter
                     .Text = "BootTools - Ver " & Application.ProductVersion & " - " & FullPath
                     UpdateGridFlash()
                     File_Open = True
+                Else
+                    Return False
                 End If
             Else
                 .Text = "BootTools - Ver " & Application.ProductVersion

@@ -244,6 +244,17 @@ Public Class HexFileTests
         Assert.Equal({String_Errors(6)}, Messages)
         Assert.False(File_Open)
         Assert.DoesNotContain("Dfcp411", Main().Text)
+
+        SelectDomino("DFTOUCH")             ' /ENDOFLINETEST: the refused file's EEPROM is not read
+        EndOfLineTestMode = True
+        Try
+            OpenWithMenu("DFTOUCH10.hex")
+            OpenWithMenu("DFTOUCH13.hex")
+        Finally
+            EndOfLineTestMode = False
+        End Try
+        Assert.Equal({String_Errors(6)}, Messages)
+        Assert.Equal(New Byte() {&HDE, &HAD}, {EepromMemory(0), EepromMemory(1)})
     End Sub
 
 End Class
