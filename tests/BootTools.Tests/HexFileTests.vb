@@ -7,9 +7,10 @@ Imports Xunit
 ''' <summary>
 ''' File > Open, New, the recent files and the memory grids, through the main window's own menu
 ''' items. A timer answers the open dialog with a file of data\ (or cancels it) and closes each
-''' message box, keeping its text.
+''' message box, keeping its text. Each test starts the main window and ends by closing it.
 ''' </summary>
 Public Class HexFileTests
+    Implements IDisposable
 
     Private Const Flags = BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Messages As New List(Of String)
@@ -18,6 +19,11 @@ Public Class HexFileTests
     Private Shared Function Data(ByVal Name As String, <CallerFilePath> Optional ByVal Src As String = "") As String
         Return Path.Combine(Path.GetDirectoryName(Src), "data", Name)
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BootTools.My.MyProject.Forms.frm_BootTools.Close()
+        File.Delete(Path.Combine(Application.StartupPath, "BootTools.ini"))
+    End Sub
 
     Private Shared Function Main() As frm_BootTools
         Dim f = BootTools.My.MyProject.Forms.frm_BootTools
@@ -93,7 +99,6 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub OpenShowsTheFileInTheGrid()
-        NewWithMenu()
         OpenWithMenu("df4i30.hex")
         Assert.Empty(Messages)
         Assert.True(File_Open)
@@ -108,11 +113,7 @@ Public Class HexFileTests
     Public Sub EachFamilyShowsItsBytesAtTheirAddresses()
         SelectDomino("DFTOUCH")             ' PIC18: byte addresses, type-04 upper word 0001
         EndOfLineTestMode = True            ' /ENDOFLINETEST: EEPROM at F00000, fuses at 300000
-        Try
-            OpenWithMenu("DFTOUCH10.hex")
-        Finally
-            EndOfLineTestMode = False
-        End Try
+        OpenWithMenu("DFTOUCH10.hex")
         Assert.Empty(Messages)
         GoToAddress("600")
         Assert.Equal("00600", RowHeader(0))
@@ -139,7 +140,6 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub OpenThenCancelKeepsTheOpenFile()
-        NewWithMenu()
         OpenWithMenu("df4i30.hex")
         OpenWithMenu(Nothing)
         Assert.True(File_Open)
@@ -149,8 +149,7 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub NewAfterTheSecondProcessorVariantSelectsTheFirstModule()
-        NewWithMenu()
-        OpenWithMenu("df4i80.hex")
+        OpenWithMenu("df4i80.hex")          ' right after the start
         Assert.Empty(Messages)
         Assert.Equal("PIC16F886", Main().tss_PicSelected.Text)
         Assert.Equal("018A", Cell(4, 0))
@@ -163,46 +162,33 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub RecentFileIsKeptAcrossARestartAndOpens()
-        Dim Ini = Path.Combine(Application.StartupPath, "BootTools.ini")
-        Try
-            NewWithMenu()
-            OpenWithMenu("df4i30.hex")
-            Main().Close()                  ' writes BootTools.ini
-            NewWithMenu()                   ' a new main window reads it
-            Dim Item = Main().smnu_PathFile(Array.IndexOf(PathFileName, Data("df4i30.hex")))
-            Assert.True(Item.Available)
-            Assert.EndsWith("df4i30.hex", Item.Text)
-            Answer(Sub() Item.PerformClick())
-            Assert.Empty(Messages)
-            Assert.True(File_Open)
-            Assert.Equal("018A", Cell(4, 0))
-        Finally
-            File.Delete(Ini)
-        End Try
+        OpenWithMenu("df4i30.hex")
+        Main().Close()                      ' writes BootTools.ini
+        Dim Item = Main().smnu_PathFile(0)  ' a new main window reads it
+        Assert.True(Item.Available)
+        Assert.Equal(Data("df4i30.hex"), PathFileName(0))
+        Assert.EndsWith("df4i30.hex", Item.Text)
+        Answer(Sub() Item.PerformClick())
+        Assert.Empty(Messages)
+        Assert.True(File_Open)
+        Assert.Equal("018A", Cell(4, 0))
     End Sub
 
     <Fact>
     Public Sub RecentListSkipsAMissingFileAndRefusesAWrongOne()
-        Dim Ini = Path.Combine(Application.StartupPath, "BootTools.ini")
-        Try
-            Main().Close()
-            File.WriteAllLines(Ini, {"FAST_FILE_PATH1=" & Data("gone30.hex"), "FAST_FILE_PATH2=" & Data("df4i31.hex"), "FAST_FILE_PATH3=" & Data("df4i30.hex")})
-            Main()
-            Assert.Equal({Data("df4i31.hex"), Data("df4i30.hex"), Nothing, Nothing}, PathFileName)
-            Assert.True(Main().smnu_PathFile(1).Available)
-            Answer(Sub() Main().smnu_PathFile(0).PerformClick())
-            Assert.Equal({String_Errors(6)}, Messages)
-            Assert.False(File_Open)
-            UpdateGridFlash()                   ' the image before the click is back
-            Assert.Equal("3FFF", Cell(4, 0))
-        Finally
-            File.Delete(Ini)
-        End Try
+        File.WriteAllLines(Path.Combine(Application.StartupPath, "BootTools.ini"), {"FAST_FILE_PATH1=" & Data("gone30.hex"), "FAST_FILE_PATH2=" & Data("df4i31.hex"), "FAST_FILE_PATH3=" & Data("df4i30.hex")})
+        Assert.True(Main().smnu_PathFile(1).Available)
+        Assert.Equal({Data("df4i31.hex"), Data("df4i30.hex"), Nothing, Nothing}, PathFileName)
+        Answer(Sub() Main().smnu_PathFile(0).PerformClick())
+        Assert.Equal({String_Errors(6)}, Messages)
+        Assert.False(File_Open)
+        UpdateGridFlash()                   ' the image before the click is back
+        Assert.Equal("3FFF", Cell(4, 0))
     End Sub
 
     <Fact>
     Public Sub FwCodeInTheFileNamePicksTheProcessorVariant()
-        NewWithMenu()
+        Main()
         Assert.True(CheckFwRevVsPicType("df4i3F.hex"))
         Assert.Equal(0, PicPointerArray)
         Assert.True(CheckFwRevVsPicType("DF4I80.HEX"))
@@ -229,7 +215,6 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub WrongNameBadLineAndWrongIdAreRefusedWithTheirMessages()
-        NewWithMenu()
         OpenWithMenu("DFTOUCH10.hex")
         Assert.Equal({String_Errors(6) & vbCrLf & String_Errors(8) & "DFTOUCH10.hex" & vbCrLf & String_Errors(9) & "df4iXX.HEX"}, Messages)
         OpenWithMenu("df4i32.hex")
@@ -247,12 +232,8 @@ Public Class HexFileTests
 
         SelectDomino("DFTOUCH")             ' /ENDOFLINETEST: the refused file's EEPROM is not read
         EndOfLineTestMode = True
-        Try
-            OpenWithMenu("DFTOUCH10.hex")
-            OpenWithMenu("DFTOUCH13.hex")
-        Finally
-            EndOfLineTestMode = False
-        End Try
+        OpenWithMenu("DFTOUCH10.hex")
+        OpenWithMenu("DFTOUCH13.hex")
         Assert.Equal({String_Errors(6)}, Messages)
         Assert.Equal(New Byte() {&HDE, &HAD}, {EepromMemory(0), EepromMemory(1)})
     End Sub
