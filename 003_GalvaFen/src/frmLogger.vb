@@ -4,7 +4,7 @@ Public Class frmLogger
     ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     Public Sub WriteLog(ByVal sText As String, ByVal n As Integer)
         Dim i As Integer, sLine As String
-        sLine = Format(Now, "HH:mm:ss.fff") & " " & sText
+        sLine = Format(Now, "HH:mm:ss.fff") & " " & sText.TrimEnd()
         If LeftStr(sText, 2) = "TX" Then
             For i = 0 To Math.Min(n, UBound(TxBytes)) : sLine = sLine & " " & Hex(TxBytes(i)).PadLeft(2, "0"c) : Next
         ElseIf LeftStr(sText, 2) = "RX" Then
