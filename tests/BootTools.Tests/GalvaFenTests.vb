@@ -95,6 +95,16 @@ Public Class GalvaFenTests
     End Sub
 
     <Fact>
+    Public Sub ABoardThatStopsAnsweringTimesOutAndDropsTheLink()
+        Dim b As New GalvaFenBoard
+        Connect(b.Port) : Assert.True(clsDriver.ComOnLine)
+        b.Dispose()
+        clsDriver.ReadIRAM(8) : clsDriver.Send(IntPtr.Zero)
+        Assert.False(clsDriver.Answer)
+        Assert.False(clsDriver.ComOnLine) : Assert.False(clsDriver.PortOpen)
+    End Sub
+
+    <Fact>
     Public Sub SettingsDialogReadsTheBoardAndWritesItBack()
         Dim sIP As String = Nothing
         Connect(Board.Port)
