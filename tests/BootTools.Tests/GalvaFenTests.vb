@@ -70,11 +70,18 @@ Public Class GalvaFenTests
 
     <Fact>
     Public Sub ConnectOverTcpShowsTheIdentityAndDisableCloses()
-        clsDriver.RemoteIPInterface = "Webcon"
-        Connect(Board.Port)
+        Dim sID As String = Nothing
+        clsDriver.Initialize() : clsDriver.SlaveAddress = "5"
+        clsDriver.RemoteIPInterface = "Webcon" : clsDriver.RemoteIPInterface = "Other"
+        clsDriver.RemoteIP = "127.0.0.1" : clsDriver.RemotePort = Board.Port
+        OnDialog(Sub()
+                     CType(Ctl(clsDriver.frmDRV, "chkIP"), CheckBox).Checked = True   'the user ticks "Use IP Address"
+                     sID = Ctl(clsDriver.frmDRV, "lblID").Text & " " & Ctl(clsDriver.frmDRV, "lblInterface").Text
+                     CType(Ctl(clsDriver.frmDRV, "btnClose"), Button).PerformClick()
+                 End Sub)
+        clsDriver.ShowDriver()
+        Assert.Equal("TESTDEVICE FW. 4.A : 1.2", sID)
         Assert.True(clsDriver.PortOpen) : Assert.True(clsDriver.ComOnLine)
-        Assert.Equal("TESTDEVICE", Ctl(clsDriver.frmDRV, "lblID").Text)
-        Assert.Equal("FW. 4.A : 1.2", Ctl(clsDriver.frmDRV, "lblInterface").Text)
         Assert.Equal(1, clsDriver.IDDevice)
         clsDriver.frmDRV.ClosePort()
         Assert.False(clsDriver.PortOpen) : Assert.False(clsDriver.RemoteIPEnabled)
