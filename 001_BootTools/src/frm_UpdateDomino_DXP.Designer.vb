@@ -212,6 +212,7 @@ Partial Class frm_UpdateDomino_DXP
         '
         'lblStatus
         '
+        Me.lblStatus.AutoSize = True
         Me.lblStatus.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblStatus.ForeColor = System.Drawing.Color.Blue
         Me.lblStatus.Location = New System.Drawing.Point(10, 70)
