@@ -103,7 +103,7 @@ Public Class clsDriver
         Set(ByVal value As String)
             For Each r As RadioButton In New RadioButton() {frmDRV.optDFRS, frmDRV.optDFUSB, frmDRV.optDFAPP, frmDRV.optDFTS, _
                                                            frmDRV.optDFCP, frmDRV.optDFPRO, frmDRV.optDFWEB, frmDRV.optDFH, frmDRV.optWEBCON}
-                If r.Text = value Then
+                If r.Name = "opt" & value Then
                     r.Checked = True
                     frmDRV.optInterface_Click(r, Nothing)
                 End If
