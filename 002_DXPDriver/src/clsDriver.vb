@@ -173,22 +173,17 @@ Public Class clsDriver
     Public Shared Sub ProgramFlash(ByVal address As Integer, ByVal data As Integer)
         QMessage(Asc("D"), CByte((address >> 8) And &HFF), CByte(address And &HFF), CByte((data >> 8) And &HFF), CByte(data And &HFF))
     End Sub
+    ''' <summary>
+    ''' DXP+ memory read, write and boot messages: [a or mode][address, 4 bytes][len][data(len)].
+    ''' </summary>
     Public Shared Sub DXPPRead(ByVal a As Byte, ByVal address As Long, ByVal len As Integer)
-        QMessage(Asc("X"), a, CByte((address >> 16) And &HFF), CByte((address >> 8) And &HFF), CByte(address And &HFF), CByte(len And &HFF))
+        QDXPP(Asc("X"), a, address, len, Nothing)
     End Sub
     Public Shared Sub DXPPWrite(ByVal a As Byte, ByVal address As Long, ByVal len As Integer, ByVal data() As Byte)
-        Dim d(len + 4) As Byte
-        d(0) = a : d(1) = CByte((address >> 16) And &HFF) : d(2) = CByte((address >> 8) And &HFF)
-        d(3) = CByte(address And &HFF) : d(4) = CByte(len And &HFF)
-        Array.Copy(data, 0, d, 5, len)
-        QMessage(Asc("Y"), d)
+        QDXPP(Asc("Y"), a, address, len, data)
     End Sub
     Public Shared Sub DXPPBoot(ByVal mode As Byte, ByVal address As Long, ByVal len As Integer, ByVal data() As Byte)
-        Dim d(len + 4) As Byte
-        d(0) = mode : d(1) = CByte((address >> 24) And &HFF) : d(2) = CByte((address >> 16) And &HFF)
-        d(3) = CByte((address >> 8) And &HFF) : d(4) = CByte(address And &HFF)
-        Array.Copy(data, 0, d, 5, len)
-        QMessage(Asc("U"), d)
+        QDXPP(Asc("U"), mode, address, len, data)
     End Sub
     ''' <summary>
     ''' Tells the Webcon/HSYCO server to stop polling the bus: NORRORIX command &amp;H40, payload 1.

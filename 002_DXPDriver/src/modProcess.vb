@@ -12,15 +12,19 @@
 '  - The code is the queue code and the answer echoes it, except Whois, answered with &H80.
 '
 ' Requests (payload after the code):
-'  "@" Whois         0 0 0 0                 answer: 0 0 ID VER (code &H80)
+'  "@" Whois         0 0 0 0                 answer: 0 0 ID VER, direct and DXP+ alike (WriteID reads
+'                                             the ID at DXPData + 2), code &H80
 '  "B" Transmit      code address dataH dataL answer: the module's message, e.g. type address ID VER
 '  "E" DXPBoot       id index dataH dataL     answer: RxData(0) <> 0 accepted, else 0 0 0 error
 '  "D" ProgramFlash  addrH addrL dataH dataL  answer: the same four bytes (echo), else 0 0 0 error
 '  "C" Spy           0 0 0 0
-'  "X" DXPPRead      a addrU addrH addrL n            answer data: the n bytes read
-'  "Y" DXPPWrite     a addrU addrH addrL n data(n)    answer data: as the read
-'  "U" DXPPBoot      mode a3 a2 a1 a0 data(len)       answer data: status a2 a1 a0 data(len) echo,
-'                                                     status <> 0 accepted
+'  "X" DXPPRead      a a3 a2 a1 a0 n          answer data: the n bytes read (BootTools reads the
+'                                             calibration word's high byte at RxData(1))
+'  "Y" DXPPWrite     a a3 a2 a1 a0 n data(n)  answer data: status <> 0 accepted
+'  "U" DXPPBoot      mode a3 a2 a1 a0 n data(n)
+'                                             answer data: status a2 a1 a0 data(n) echo, status <> 0
+'                                             accepted (mode 0 + activation code enters boot, &H55 +
+'                                             address writes a block, &H55 + reset code leaves)
 '  0 NORRORIX        native frame [0][command][len][payload][check high][check low]
 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 Module modProcess
@@ -34,6 +38,13 @@ Module modProcess
         DXPQueue(WrPointer).Data = d
         WrPointer += 1
         If WrPointer > 15 Then WrPointer = 0
+    End Sub
+    Public Sub QDXPP(ByVal code As Byte, ByVal a As Byte, ByVal address As Long, ByVal len As Integer, ByVal data() As Byte)
+        Dim d(len + 5) As Byte
+        d(0) = a : d(1) = CByte((address >> 24) And &HFF) : d(2) = CByte((address >> 16) And &HFF)
+        d(3) = CByte((address >> 8) And &HFF) : d(4) = CByte(address And &HFF) : d(5) = CByte(len And &HFF)
+        If data IsNot Nothing Then Array.Copy(data, 0, d, 6, len)
+        QMessage(code, d)
     End Sub
     Public Sub QWhois()
         QMessage(Asc("@"), 0, 0, 0, 0)
