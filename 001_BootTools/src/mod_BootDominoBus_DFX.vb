@@ -15,7 +15,7 @@ Friend Module mod_BootDominoBus_DFX
     ''' last attempt sets its specific error.
     ''' </summary>
     Private Const MAXRETRY As Integer = 11
-    Private IDModule, FwVersion As Integer
+    Friend IDModule, FwVersion As Integer
     Private Result As String
     Private ErrorCounter As Integer
 

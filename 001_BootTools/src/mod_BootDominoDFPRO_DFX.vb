@@ -168,7 +168,7 @@ Module mod_BootDominoDFPRO_DFX
 
 		Dfx_GUI = frm_UpdateDomino_DXP
 		' Only firmware version 16 gets this calibration check.
-		If FwVersion <> 16 Then Exit Sub
+		If mod_BootDominoBus_DFX.FwVersion <> 16 Then Exit Sub
 
 		Try
 			'Read memory locations
@@ -188,10 +188,14 @@ Module mod_BootDominoDFPRO_DFX
 								DXPDriver.clsDriver.Process()
 								If Not DXPDriver.clsDriver.Ack Then
 									If retries = MAXRETRY Then Dfx_GUI.lblStatus.Text = String_Warnings(2)
+								Else
+									Exit Sub
 								End If
 							Else
 								If retries = MAXRETRY Then Dfx_GUI.lblStatus.Text = String_Warnings(2)
 							End If
+						Else
+							Exit Sub
 						End If
 					Else
 						If retries = MAXRETRY Then Dfx_GUI.lblStatus.Text = String_Warnings(2)

@@ -272,12 +272,12 @@ Public Class clsBoard
                 r(0) = 1 : r(1) = CByte((a >> 16) And &HFF) : r(2) = CByte((a >> 8) And &HFF) : r(3) = CByte(a And &HFF)
                 Select Case Chr(f(1))
                     Case "X"
-                        Array.Copy(GetMem(EEPROM, CInt(a And &HFFFFFF), n, &HFF), 0, r, 4, n)
+                        Return DReply(f, True, GetMem(EEPROM, CInt(a And &HFFFFFF), n, &HFF))   'the n bytes read
                     Case "Y"
                         If d.Length < 6 + n Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
                         Dim bData(n - 1) As Byte : Array.Copy(d, 6, bData, 0, n)
                         PutMem(EEPROM, CInt(a And &HFFFFFF), bData)
-                        Array.Copy(bData, 0, r, 4, n)
+                        Return DReply(f, True, New Byte() {1})      'status
                     Case Else
                         If d(0) = 0 AndAlso a = ActCode Then
                             BootMode = True
