@@ -150,6 +150,8 @@ Module mod_BootDominoDFPRO_DFX
 			Dfx_GUI.lblStatus.Text = String_Warnings(7)
 			Dfx_GUI.pbStatus.Value = 100
 			DXPDriver.clsDriver.ComBaudRate = StoreComSettings
+			'Back to the DFRS communication of the ID request
+			DXPDriver.clsDriver.DFInterface = "-" : DXPDriver.clsDriver.DFInterface = "DFRS"
 			ProgramDFPRO = True
 		Catch ex As Exception
 			Write_LogFile(ex, "ProgramDFPRO()")

@@ -24,19 +24,11 @@ Public Class UpdateDominoDxpTests
         Return f
     End Function
 
-    ''' <summary>The stand-in serves its connections on a thread until the listener stops.</summary>
+    ''' <summary>The stand-in on a free 127.0.0.1 port, until the listener stops.</summary>
     Private Shared Function StartBoard(ByVal b As clsBoard) As TcpListener
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port
-        Dim th As New Threading.Thread(Sub()
-                                           Try
-                                               Do
-                                                   Using c = l.AcceptTcpClient() : modStandIn.Serve(b, c) : End Using
-                                               Loop
-                                           Catch
-                                           End Try
-                                       End Sub) With {.IsBackground = True}
-        th.Start()
+        b.Setup()
+        Dim l = modStandIn.Listen(b, 0)
+        Port = CType(l.LocalEndpoint, IPEndPoint).Port
         Return l
     End Function
 
@@ -86,10 +78,13 @@ Public Class UpdateDominoDxpTests
         f.btnId.PerformClick()
         Assert.Equal(sIdStatus, f.lblStatus.Text)
         f.btnProgram.PerformClick()
+        Assert.Equal(sIdStatus, f.lblStatus.Text)          ' the restarted module answered ID
         Dim sLog As String = File.ReadAllLines(FullPathLogFile)(0)
         f.Close()
         DXPDriver.clsDriver.frmDRV.ClosePort()
-        DXPDriver.clsDriver.DFInterface = "DFRS"     ' the DFPRO update leaves DXP+ framing on
+        DXPDriver.clsDriver.DFInterface = "DFRS"            ' a DFPRO's Whois leaves DXPData at 3 (stale for the next interface)
+        Main().Close()                                      ' writes BootTools.ini
+        File.Delete(Path.Combine(Application.StartupPath, "BootTools.ini"))
         Return sLog
     End Function
 
