@@ -14,9 +14,10 @@ Public Class DXPDriverTests
             Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
             Do Until IO.Directory.Exists(IO.Path.Combine(d.FullName, "stubs")) : d = d.Parent : Loop
             l.Start() : Port = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port : l.Stop()
-            p = Process.Start(New ProcessStartInfo("mono", IO.Path.Combine(d.FullName, "stubs/StandInBoard/bin/Debug/net48/StandInBoard.exe") &
-                              " --port " & Port & " --dxp DFRS --dxpver 2.3 --family pic16 --id 0x21 --addr 5 --fw 1.4") With
-                              {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim sExe As String = IO.Path.Combine(d.FullName, "stubs", "StandInBoard", "bin", "Debug", "net48", "StandInBoard.exe")
+            Dim sArgs As String = " --port " & Port & " --dxp DFRS --dxpver 2.3 --family pic16 --id 0x21 --addr 5 --fw 1.4"
+            If Type.GetType("Mono.Runtime") IsNot Nothing Then sArgs = """" & sExe & """" & sArgs : sExe = "mono"
+            p = Process.Start(New ProcessStartInfo(sExe, sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
             p.StandardOutput.ReadLine()
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
