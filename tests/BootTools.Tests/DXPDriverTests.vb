@@ -3,25 +3,20 @@ Imports DXPDriver
 
 ''' <summary>DXPDriver jobs over TCP on 127.0.0.1, through clsDriver as BootTools calls it.</summary>
 Public Class DXPDriverTests
-    ' The stand-in board (stubs/StandInBoard) on a free 127.0.0.1 port: a DFRS interface, version
-    ' 2.3, with the output module ID &H21 at bus address 5.
+    ' The stand-in board (stubs/StandInBoard, its class in-process) on a free 127.0.0.1 port: a DFRS
+    ' interface, version 2.3, with the output module ID &H21 at bus address 5.
     Private Class DFRSBoard
         Implements IDisposable
         Public Port As Integer
-        Private p As Process
+        Private l As System.Net.Sockets.TcpListener
         Public Sub New()
-            Dim d As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-            Dim l As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
-            Do Until IO.Directory.Exists(IO.Path.Combine(d.FullName, "stubs")) : d = d.Parent : Loop
-            l.Start() : Port = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port : l.Stop()
-            Dim sExe As String = IO.Path.Combine(d.FullName, "stubs", "StandInBoard", "bin", "Debug", "net48", "StandInBoard.exe")
-            Dim sArgs As String = " --port " & Port & " --dxp DFRS --dxpver 2.3 --family pic16 --id 0x21 --addr 5 --fw 1.4"
-            If Type.GetType("Mono.Runtime") IsNot Nothing Then sArgs = """" & sExe & """" & sArgs : sExe = "mono"
-            p = Process.Start(New ProcessStartInfo(sExe, sArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            p.StandardOutput.ReadLine()
+            Dim b As New StandInBoard.clsBoard With {.DXPKind = "DFRS", .DXPVersion = &H23, .Family = "pic16", .ModuleID = &H21, .BusAddress = 5, .FwMajor = 1, .FwMinor = 4}
+            b.Setup()
+            l = StandInBoard.modStandIn.Listen(b, 0)
+            Port = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
-            p.Kill() : p.WaitForExit()
+            l.Stop()
         End Sub
     End Class
     Private Shared Function Ctl(sName As String) As Control
