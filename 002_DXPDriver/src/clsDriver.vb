@@ -120,7 +120,7 @@ Public Class clsDriver
             If PortNumber = 0 Then Return False Else Return True
         End Get
     End Property
-    Public Shared Property ComSettings() As String
+    Public Shared ReadOnly Property ComSettings() As String
         Get
             Dim sConfig As String
             If frmDRV.chkIP.Checked = False And PortNumber <> 0 Then
@@ -131,9 +131,6 @@ Public Class clsDriver
             End If
             Return sConfig
         End Get
-        Set(ByVal Value As String)
-            ComBaudRate = Value
-        End Set
     End Property
     ''' <summary>
     ''' Only the part after ":" counts: the baud rate changes without reopening the port.
