@@ -25,7 +25,7 @@ Module mod_UpdateElrotorRtcc
     ''' matching reply into the form's Rtcc fields.
     ''' </summary>
     Public Function NORRORIX_ReadRAM_PIC(ByVal frm_Handles As IntPtr) As Boolean
-        'The terminal send the " share date / Hour " and the chip answer with the current value (BCD Format)
+        'The terminal send the " share date / Hour " and the chip answer with the current value (binary, as written)
         ' This command is the readeback
         Buffer_TX = New Byte(6) {} 'Allocate space for the Tx
         ' 261 bytes of room for the reply, though only bytes 0 to 9 are read.
@@ -74,7 +74,7 @@ Module mod_UpdateElrotorRtcc
                                     .Rtcc_DayOfWeek = Buffer_RX(6)
                                     .Rtcc_Day = Buffer_RX(7)
                                     .Rtcc_Month = Buffer_RX(8)
-                                    .Rtcc_Year = Buffer_RX(9)
+                                    .Rtcc_Year = Buffer_RX(9) + 2000
                                     Exit For
                                 Else
                                     If index = 2 Then
@@ -84,6 +84,9 @@ Module mod_UpdateElrotorRtcc
                                     End If
                                 End If
                             End If
+                        ElseIf index = 2 Then
+                            .lblStatus.Text = String_Errors(26)
+                            Return False
                         End If
                     Else
                         ' No answer before the driver timeout on the last attempt.
@@ -163,6 +166,9 @@ Module mod_UpdateElrotorRtcc
                                     Return False
                                 End If
                             End If
+                        ElseIf index = 2 Then
+                            .lblStatus.Text = String_Errors(25)
+                            Return False
                         End If
                     Else
                         If index = 2 Then

@@ -30,7 +30,7 @@ Public Class clsBoard
     Public Outs As New Dictionary(Of Integer, ULong)
     Public Virtuals As New Dictionary(Of Integer, Byte)
     Public WebconState As Byte = 2
-    Private ClockBase As Date = Date.Now
+    Public ClockBase As Date = Date.Now             'clock at start (RAM 0..6), runs on
     Private ClockRun As Stopwatch = Stopwatch.StartNew()
     Private BootHalf As Boolean                 'first half of a two-message DXP activation seen
     Private ValCount, ValHi As Integer          'DXP: run of erased writes that opened the boot session

@@ -10,6 +10,7 @@
 '   --s TEXT         8 characters of the 's' answer
 '   --ver MA.MI      co-processor firmware;  --fw MA.MI  main (module) firmware
 '   --password TEXT  password the board asks for (none by default)
+'   --clock "yyyy-MM-dd HH:mm:ss"  the clock at start (RAM 0..6; default: the PC's)
 '   --dxp KIND       DXP interface instead of NORRORIX: DFRS DFUSB DFAPP (direct) DFTS DFCP DFPRO DFWEB (DXP+)
 '   --dxpver MA.MI   interface version for Whois
 '   --act HEX --rst HEX  boot activation / reset codes (defaults: NORRORIX 55AA3CC3/AA55C33C,
@@ -37,6 +38,7 @@ Public Module modStandIn
                 Case "--ver" : Ver(sVal, Board.CoMajor, Board.CoMinor)
                 Case "--fw" : Ver(sVal, Board.FwMajor, Board.FwMinor)
                 Case "--password" : Board.Password = sVal
+                Case "--clock" : Board.ClockBase = Date.ParseExact(sVal, "yyyy-MM-dd HH:mm:ss", Nothing)
                 Case "--dxp" : Board.DXPKind = sVal.ToUpper
                 Case "--dxpver"
                     Dim h, l As Byte : Ver(sVal, h, l) : Board.DXPVersion = (h << 4) Or (l And 15)
