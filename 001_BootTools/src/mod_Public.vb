@@ -42,6 +42,9 @@ Module mod_Public
     ''' Device identity read by the NORRORIX driver (GalvaFen.clsDriver.IDDevice), compared in
     ''' Enable Communication: 1 = the device answers "MCP4", 2 = it answers "DFCP4" (GalvaFen
     ''' IS_MCP4, IS_DFCP4). 0 is an unidentified device; the driver gives no other value.
+    ''' MCPXT and DFCP are the answers that suit the MCP4 and DFCP4 modules (warnings 50-53); an MCP4
+    ''' or a DFAPP that cannot update the module (54, 55) is a kind the driver does not tell apart,
+    ''' so those two take values it never gives and the warnings never fire on a board of the right kind.
     ''' </summary>
     Public Enum DeviceId
         MCPXT = 1

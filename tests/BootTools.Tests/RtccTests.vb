@@ -30,12 +30,15 @@ Public Module UserRun
     Private Function mono_runtime_set_main_args(argc As Integer, argv As String()) As Integer
     End Function
 
+    Private OldArgs As String()
+
+    ''' <summary>Starts the main window with the switches (the command line stays BootTools.exe's,
+    ''' so Application.StartupPath, where BootTools.ini goes, is the test folder, until CloseMain).</summary>
     Public Function StartMain(ByVal ParamArray Switches() As String) As frm_BootTools
-        Dim OldArgs As String() = Environment.GetCommandLineArgs()
+        If OldArgs Is Nothing Then OldArgs = Environment.GetCommandLineArgs()
         mono_runtime_set_main_args(Switches.Length + 1, {"BootTools.exe"}.Concat(Switches).ToArray())
         Dim f = BootTools.My.MyProject.Forms.frm_BootTools
         f.Show()
-        mono_runtime_set_main_args(OldArgs.Length, OldArgs)
         Return f
     End Function
 
@@ -43,6 +46,7 @@ Public Module UserRun
         BootTools.My.MyProject.Forms.frm_BootTools.Close()
         mod_Public.ElrotorModuleMode = False
         IO.File.Delete(IO.Path.Combine(Application.StartupPath, "BootTools.ini"))
+        mono_runtime_set_main_args(OldArgs.Length, OldArgs) : OldArgs = Nothing
     End Sub
 
     ''' <summary>Module menu item Name under Bus (any type).</summary>
@@ -124,5 +128,35 @@ Public Class RtccTests
                 CloseMain()
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub AClockAnswerThatFailsItsCheckIsNotShownAsRead()
+        ' A board that answers the driver's ID requests, and the clock read with wrong check bytes
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        Dim th As New Threading.Thread(Sub()
+                                           Dim s = l.AcceptTcpClient().GetStream(), b(255) As Byte
+                                           Do While s.Read(b, 0, 256) > 0
+                                               Dim iLen As Integer = If(b(1) = &H70, 68, If(b(1) = &H73, 8, 7)), r(iLen + 4) As Byte
+                                               r(1) = b(1) : r(2) = CByte(iLen)
+                                               If b(1) <> &H7D Then r(iLen + 4) = CByte(r(1) + r(2))
+                                               s.Write(r, 0, r.Length)
+                                           Loop
+                                       End Sub) With {.IsBackground = True}
+        th.Start()
+        Dim m = StartMain("/ELROTOR")
+        Try
+            UserRun.Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+            PickModule(m.smnu_Bralebex, "AllInOne")
+            Answer(Sub() m.smnu_ProgramComm.PerformClick())
+            Dim f = BootTools.My.MyProject.Forms.frm_AllInOneSetDateHour
+            f.btn_ReadRtcc.PerformClick()
+            Assert.Equal(String_Errors(26), f.lblStatus.Text)
+            f.Close()
+        Finally
+            CloseMain()
+            l.Stop()
+        End Try
     End Sub
 End Class
