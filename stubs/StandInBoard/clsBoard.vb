@@ -241,7 +241,7 @@ Public Class clsBoard
         ''''' REQUEST LAYOUT (align here with DXPDriver's senders) '''''
         ' direct: [SlaveAddress][code][4 payload][check]; DXP+: [SlaveAddress][code][len][data][check]
         ' (DXPDriver modProcess): "@" 0 0 0 0; "B" type adr H L; "E" id index H L; "D" adrH adrL H L;
-        ' "X" a A2 A1 A0 n; "Y" a A2 A1 A0 n data; "U" mode A3 A2 A1 A0 data
+        ' "X" a A3 A2 A1 A0 n; "Y" a A3 A2 A1 A0 n data; "U" mode A3 A2 A1 A0 n data
         Dim d() As Byte
         If bPlus Then
             d = New Byte(f.Length - 5) {} : Array.Copy(f, 3, d, 0, d.Length)
@@ -264,23 +264,23 @@ Public Class clsBoard
                 If Not WriteMem(a, d, 2, 2) Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 TrackValidation(a, ((CInt(d(2)) << 8) Or d(3)) = If(Family = "pic16", &H3FFF, &HFFFF))
                 Return DReply(f, bPlus, New Byte() {d(0), d(1), d(2), d(3)})
-            Case "X", "Y"   'DXP+ read / write: [a][A2][A1][A0][n] (+ n data); answer: the n bytes
-                If d.Length < 5 OrElse (f(1) = Asc("Y") AndAlso d.Length < 5 + d(4)) Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
-                Dim a As Integer = (CInt(d(1)) << 16) Or (CInt(d(2)) << 8) Or d(3)
+            Case "X", "Y"   'DXP+ read / write: [a][A3][A2][A1][A0][n] (+ n data); answer: the n bytes
+                If d.Length < 6 OrElse (f(1) = Asc("Y") AndAlso d.Length < 6 + d(5)) Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
+                Dim a As Integer = CInt(Code(d, 1) And &HFFFFFFUI)
                 If f(1) = Asc("Y") Then
-                    Dim bData(d(4) - 1) As Byte : Array.Copy(d, 5, bData, 0, d(4)) : PutMem(EEPROM, a, bData)
+                    Dim bData(d(5) - 1) As Byte : Array.Copy(d, 6, bData, 0, d(5)) : PutMem(EEPROM, a, bData)
                 End If
-                Return DReply(f, True, GetMem(EEPROM, a, d(4), &HFF))
-            Case "U", "_"   'DXP+ boot: [mode][A3][A2][A1][A0][data]; answer: [status][A2][A1][A0][data]
-                If d.Length < 5 Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
-                Dim a As UInteger = Code(d, 1), n As Integer = d.Length - 5
+                Return DReply(f, True, GetMem(EEPROM, a, d(5), &HFF))
+            Case "U", "_"   'DXP+ boot: [mode][A3][A2][A1][A0][n][data]; answer: [status][A2][A1][A0][data]
+                If d.Length < 6 Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
+                Dim a As UInteger = Code(d, 1), n As Integer = d.Length - 6
                 Dim r(3 + n) As Byte
-                r(0) = 1 : r(1) = d(2) : r(2) = d(3) : r(3) = d(4) : Array.Copy(d, 5, r, 4, n)
+                r(0) = 1 : r(1) = d(2) : r(2) = d(3) : r(3) = d(4) : Array.Copy(d, 6, r, 4, n)
                 If d(0) = 0 AndAlso a = ActCode Then
                     BootMode = True
                 ElseIf d(0) = &H55 AndAlso a = RstCode Then
                     BootMode = False
-                ElseIf Not (d(0) = &H55 AndAlso BootMode AndAlso WriteMem(CInt(a), d, 5, n)) Then
+                ElseIf Not (d(0) = &H55 AndAlso BootMode AndAlso WriteMem(CInt(a), d, 6, n)) Then
                     r = New Byte(3 + n) {} : r(3) = &HFF    'refused: status 0, same length
                 End If
                 Return DReply(f, True, r)
