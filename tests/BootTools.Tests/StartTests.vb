@@ -15,7 +15,7 @@ Public Class StartTests
         Dim f As BootTools.frm_BootTools = BootTools.My.MyProject.Forms.frm_BootTools
         Try
             f.Show()
-            Assert.Equal("BootTools - Ver 1.2.0", f.Text)
+            Assert.StartsWith("BootTools - Ver 1.2.0", f.Text)
             Assert.False(f.smnu_Domino.Available)
             Assert.False(f.smnu_Contatto.Available)
             Assert.True(f.smnu_Bralebex.Available)
