@@ -2,12 +2,12 @@
 # Stand-in for the Windows file association of .pdf files (HKEY_CLASSES_ROOT\.pdf -> ProgID ->
 # shell\open\command), which Help > User Manual looks up before it opens PDF\XX\BootTools_MXX.pdf.
 # Under Mono that lookup reads Mono's file registry (MONO_REGISTRY_PATH, else /etc/mono/registry):
-# this script installs Debian's mupdf viewer (plus xdg-utils, which Mono's shell execute uses to open
-# the file) and registers it there the way a Windows viewer registers itself. Run it once, as root.
+# this script installs Debian's mupdf viewer and registers it there the way a Windows viewer registers
+# itself. Run it once, as root.
 set -euo pipefail
-if ! command -v mupdf >/dev/null 2>&1 || ! command -v xdg-open >/dev/null 2>&1; then
+if ! command -v mupdf >/dev/null 2>&1; then
   apt-get update
-  DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends mupdf xdg-utils
+  DEBIAN_FRONTEND=noninteractive apt-get install -y --no-install-recommends mupdf
 fi
 reg="${MONO_REGISTRY_PATH:-/etc/mono/registry}/ClassesRoot"
 key() { # key <path under HKCR> <default value>
