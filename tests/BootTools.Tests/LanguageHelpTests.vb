@@ -7,6 +7,7 @@ Imports Xunit
 ''' through the main window's own menu items and events. A timer answers the dialog each job opens.
 ''' </summary>
 Public Class LanguageHelpTests
+    Implements IDisposable
 
     Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
@@ -16,12 +17,18 @@ Public Class LanguageHelpTests
         Return f
     End Function
 
-    ''' <summary>Runs Act while a timer offers every open form to Ans, until Ans has answered one.</summary>
+    ''' <summary>Each test ends by closing the main window, so the next one starts it afresh.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f In Application.OpenForms.OfType(Of frm_BootTools).ToList()
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>Runs Act while a timer offers every open form to Ans; Act must get at least one answer.</summary>
     Private Shared Sub Answer(ByVal Act As Action, ByVal Ans As Func(Of Form, Boolean))
         Dim Done As Boolean = False
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
-                                   If Done Then Return
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If f.Visible AndAlso Ans(f) Then Done = True : Exit For
                                    Next
@@ -54,7 +61,7 @@ Public Class LanguageHelpTests
     End Function
 
     <Fact>
-    Public Sub LanguageTranslatesMenusMessagesModuleMenusAndDriversAndIsKeptInTheIni()
+    Public Sub LanguageTranslatesMenusMessagesModuleMenusAndDriversAndSurvivesARestart()
         Dim Ini = Application.StartupPath & "\BootTools.ini"
         Dim OldIni = If(File.Exists(Ini), File.ReadAllText(Ini), Nothing)
         Try
@@ -66,16 +73,14 @@ Public Class LanguageHelpTests
             Assert.Equal("Automatische &Erkennung", DriverText(GalvaFen.clsDriver.frmDRV, "btnAuto"))
             Assert.Equal("Automatische &Erkennung", DriverText(DXPDriver.clsDriver.frmDRV, "btnAuto"))
 
-            ' What the window writes when it closes and reads when it starts.
-            WriteIniFile()
-            Language = L_ENGLISH
-            ReadIniFile()
-            Assert.Equal(L_GERMAN, Language)
+            ' Closing writes BootTools.ini, a new main window reads it as it loads.
+            Main().Close()
+            Assert.Equal("Datei", Main().mnu_File.Text)
         Finally
             ChooseWithMenu(Function(l) l.opt_Eng)
+            Dispose()
             If OldIni Is Nothing Then File.Delete(Ini) Else File.WriteAllText(Ini, OldIni)
         End Try
-        Assert.Equal("File", Main().mnu_File.Text)
     End Sub
 
     <Fact>
@@ -97,9 +102,10 @@ Public Class LanguageHelpTests
     <Fact>
     Public Sub ReleaseNotesShowTheNotesOfTheCurrentLanguage()
         Dim Notes As String = Nothing
+        Dim Window = Main()
         Language = L_ITALIAN
         Try
-            Answer(Sub() Main().smnu_ReleaseNotes.PerformClick(),
+            Answer(Sub() Window.smnu_ReleaseNotes.PerformClick(),
                    Function(f)
                        Dim a = TryCast(f, frm_About)
                        If a Is Nothing Then Return False
