@@ -417,7 +417,7 @@ Module mod_HexConverter
 
     ''' <summary>
     ''' Shows the open dialog, checks the file name against the selected module, then loads the
-    ''' file. On any rejection, the three memory images are restored from their mirrors before the
+    ''' file. On a cancel or any rejection, the three memory images are restored from their mirrors before the
     ''' message is shown.
     ''' </summary>
     Public Function OpenFile() As Boolean
@@ -462,6 +462,10 @@ Module mod_HexConverter
                     OpenFileStep2()
                 End If
 
+            Else
+                FlashMemory = FlashMemoryMirror
+                EepromMemory = EepromMemoryMirror
+                FuseMemory = FuseMemoryMirror
             End If
 
         End With
@@ -470,7 +474,7 @@ Module mod_HexConverter
     End Function
 
     ''' <summary>
-    ''' Loads flash and checks the IDs. In EndOfLineTestMode it also parses EEPROM and fuses, each
+    ''' Loads flash and checks the IDs. In EndOfLineTestMode it also parses EEPROM and fuses of an accepted file, each
     ''' of which rereads the same file.
     ''' </summary>
     Public Function OpenFileStep2() As Boolean
@@ -485,6 +489,8 @@ Module mod_HexConverter
                     .Text = "BootTools - Ver " & Application.ProductVersion & " - " & FullPath
                     UpdateGridFlash()
                     File_Open = True
+                Else
+                    Return False
                 End If
             Else
                 .Text = "BootTools - Ver " & Application.ProductVersion
@@ -610,7 +616,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             ' A zero-length record gives an upper bound of -1 and writes nothing.
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -734,19 +740,19 @@ Module mod_HexConverter
                 End Select
             Next
             ' StopAdd is a word address here. It is rounded up to the last word of a 4-, 8- or
-            ' 32-word block, depending on PIC_Code. An exact multiple is left unchanged.
+            ' 32-word block, depending on PIC_Code. The last word of a block is left unchanged.
             If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                 If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H103 Then
-                    If (StopAdd Mod 4) > 0 Then
+                    If (StopAdd Mod 4) <> 3 Then
                         StopAdd = StopAdd + (4 - StopAdd Mod 4 - 1)
                     End If
                 ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code >= &H103 And SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H105 Then 'Small_FLASH
-                    If (StopAdd Mod 8) > 0 Then
+                    If (StopAdd Mod 8) <> 7 Then
                         StopAdd = StopAdd + (8 - StopAdd Mod 8 - 1)
                     End If
                 Else 'Medium_FLASH
                     ' Example with 32: &H105 Mod 32 = 5, so StopAdd becomes &H105 + 26 = &H11F.
-                    If (StopAdd Mod 32) > 0 Then
+                    If (StopAdd Mod 32) <> 31 Then
                         StopAdd = StopAdd + (32 - StopAdd Mod 32 - 1)
                     End If
                 End If
@@ -855,7 +861,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
                                 Buffer = CByte("&H" & Mid(FileString(ArrayCount), 10 + 2 * Index1, 2))
@@ -961,7 +967,7 @@ Module mod_HexConverter
                 Address_Offset = CInt("&H" & Mid(FileString(ArrayCount), 4, 4))
                 Data_Record = CByte("&H" & Mid(FileString(ArrayCount), 8, 2))
                 Select Case Data_Record
-                    Case DATA_RECORD
+                    Case mod_HexConverter.DATA_RECORD
 
                         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then 'PIC16F7xx
                             For Index1 As Integer = 0 To Instruction_Length - 1
@@ -1216,6 +1222,7 @@ Module mod_HexConverter
                                         FlashMemory = FlashMemoryMirror
                                         EepromMemory = EepromMemoryMirror
                                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                                        Return False
                                     Else
                                         Return True
                                     End If
@@ -1227,6 +1234,7 @@ Module mod_HexConverter
                         FlashMemory = FlashMemoryMirror
                         EepromMemory = EepromMemoryMirror
                         MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                        Return False
                     End If
 
 
@@ -1248,6 +1256,7 @@ Module mod_HexConverter
                             FlashMemory = FlashMemoryMirror
                             EepromMemory = EepromMemoryMirror
                             MsgBox(String_Errors(6), vbExclamation Or vbOKOnly, String_Errors(0))
+                            Return False
                         End If
                     End If
 

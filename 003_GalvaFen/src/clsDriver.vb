@@ -347,6 +347,7 @@ Public Class clsDriver
                     frmDRV.rbtWebcon.Checked = True
                 Case Else
                     frmDRV.rbtWebcon.Checked = False
+                    frmDRV.rbtOther.Checked = True
             End Select
         End Set
     End Property
@@ -434,6 +435,7 @@ Public Class clsDriver
         End Get
         Set(ByVal Value As String)
             frmDRV.txtAddress.Text = Value
+            Address = CByte(Val(Value))
         End Set
     End Property
     Public Shared Property ComSettings() As String
@@ -449,6 +451,7 @@ Public Class clsDriver
         End Get
         Set(ByVal Value As String)
             Dim i, j As Integer
+            If frmDRV.chkIP.Checked = True Then Exit Property 'no COM setting on an IP link (Get gives "")
             If Value <> "" Then
                 For i = 0 To frmDRV.cmbBaud.Items.Count - 1
                     If frmDRV.cmbBaud.Items(i).ToString = Right(Value, Len(Value) - InStr(Value, ":")) Then
