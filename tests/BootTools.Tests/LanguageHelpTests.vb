@@ -7,7 +7,6 @@ Imports Xunit
 ''' through the main window's own menu items and events. A timer answers the dialog each job opens.
 ''' </summary>
 Public Class LanguageHelpTests
-    Implements IDisposable
 
     Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 
@@ -16,13 +15,6 @@ Public Class LanguageHelpTests
         If Not f.Visible Then f.Show()
         Return f
     End Function
-
-    ''' <summary>Each test ends by closing the main window, so the next one starts it afresh.</summary>
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.OfType(Of frm_BootTools).ToList()
-            f.Close()
-        Next
-    End Sub
 
     ''' <summary>Runs Act while a timer offers every open form to Ans; Act must get at least one answer.</summary>
     Private Shared Sub Answer(ByVal Act As Action, ByVal Ans As Func(Of Form, Boolean))
@@ -78,7 +70,7 @@ Public Class LanguageHelpTests
             Assert.Equal("Datei", Main().mnu_File.Text)
         Finally
             ChooseWithMenu(Function(l) l.opt_Eng)
-            Dispose()
+            Main().Close()
             If OldIni Is Nothing Then File.Delete(Ini) Else File.WriteAllText(Ini, OldIni)
         End Try
     End Sub
