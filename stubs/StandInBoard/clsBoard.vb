@@ -156,15 +156,15 @@ Public Class clsBoard
                 a = (If(Family = "pic16" Or Family = "dspic30" Or Family = "pic24", a * 2, a)) And Not (blk - 1)
                 If a + blk > Flash.Length Then Return Status(f, False)
                 EraseRange(a, blk) : Return Status(f, True)
-            Case "|", "~", "t"  'write RAM / XRAM / EEPROM: A2 A1 A0 n data
+            Case "|", "~"       'write RAM / XRAM: A2 A1 A0 n data
                 If d.Length < 4 OrElse d.Length <> n + 4 Then Return Status(f, False)
                 Dim bData(n - 1) As Byte : Array.Copy(d, 4, bData, 0, n)
-                If c = Asc("|") Then WriteRAM(a, bData) Else PutMem(If(c = Asc("~"), XRAM, EEPROM), a, bData)
+                If c = Asc("|") Then WriteRAM(a, bData) Else PutMem(XRAM, a, bData)
                 Return Status(f, True)
-            Case "}", ChrW(127), "u"
+            Case "}", ChrW(127)
                 If d.Length <> 4 Then Return NReply(f, New Byte(NFailLen(f) - 6) {})
                 If c = Asc("}") Then Return NReply(f, ReadRAM(a, n))
-                Return NReply(f, GetMem(If(c = 127, XRAM, EEPROM), a, n, If(c = 127, 0, &HFF)))
+                Return NReply(f, GetMem(XRAM, a, n))
             Case "z", "{"       'read ins / outs: module, count; 8 bytes per module
                 If d.Length < 2 Then Return NReply(f, New Byte(NFailLen(f) - 6) {})
                 Dim r(d(1) * 8 - 1) As Byte
@@ -208,7 +208,7 @@ Public Class clsBoard
         Select Case Chr(f(1))
             Case "p" : Return 73
             Case "s" : Return 13
-            Case "M", "m", "o", "u", "}", ChrW(127) : Return If(f.Length > 6, If(f(6) = 0, 256, f(6)), 1) + 5
+            Case "M", "m", "o", "}", ChrW(127) : Return If(f.Length > 6, If(f(6) = 0, 256, f(6)), 1) + 5
             Case "z", "{" : Return If(f.Length > 4, Math.Max(f(4) * 8, 1), 1) + 5
             Case "`" : Return 10
             Case "e", "g", "h" : Return 7
@@ -251,14 +251,14 @@ Public Class clsBoard
         Select Case Chr(f(1))
             Case "@"    'Whois: [0][0][ID][VER], answer code &H80
                 Return DReply(New Byte() {f(0), &H80}, bPlus, New Byte() {0, 0, InterfaceID(), DXPVersion})
-            Case "A", "B", "Q", "R"     'bus message [type][address][data H][data L]
+            Case "B"    'bus message [type][address][data H][data L]
                 If d.Length < 4 Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 Return DReply(f, bPlus, BusMessage(d))
             Case "E"    'interface boot [id][message 1/2][H][L]
                 If d.Length < 4 Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 If BootStep(d(1) = 2, d(2), d(3)) Then Return DReply(f, bPlus, New Byte() {d(0), d(1), d(2), d(3)})
                 Return DReply(f, bPlus, New Byte() {0, d(1), 0, &HFF})
-            Case "D", "T"   'flash word write [address H][address L][data H][data L], echoed
+            Case "D"    'flash word write [address H][address L][data H][data L], echoed
                 If d.Length < 4 OrElse Not BootMode Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
                 Dim a As Integer = (CInt(d(0)) << 8) Or d(1)
                 If Not WriteMem(a, d, 2, 2) Then Return DReply(f, bPlus, New Byte() {0, 0, 0, &HFF})
@@ -271,7 +271,7 @@ Public Class clsBoard
                     Dim bData(d(5) - 1) As Byte : Array.Copy(d, 6, bData, 0, d(5)) : PutMem(EEPROM, a, bData)
                 End If
                 Return DReply(f, True, GetMem(EEPROM, a, d(5), &HFF))
-            Case "U", "_"   'DXP+ boot: [mode][A3][A2][A1][A0][n][data]; answer: [status][A2][A1][A0][data]
+            Case "U"    'DXP+ boot: [mode][A3][A2][A1][A0][n][data]; answer: [status][A2][A1][A0][data]
                 If d.Length < 6 Then Return DReply(f, True, New Byte() {0, 0, 0, &HFF})
                 Dim a As UInteger = Code(d, 1), n As Integer = d.Length - 6
                 Dim r(3 + n) As Byte
@@ -343,7 +343,7 @@ Public Class clsBoard
         Return DXPKind = "DFTS" Or DXPKind = "DFCP" Or DXPKind = "DFPRO" Or DXPKind = "DFWEB"
     End Function
     Private Shared Function IsDXPP(ByVal c As Byte) As Boolean
-        Return c = Asc("X") Or c = Asc("Y") Or c = Asc("U") Or c = Asc("_")
+        Return c = Asc("X") Or c = Asc("Y") Or c = Asc("U")
     End Function
     Private Function InterfaceID() As Byte
         Select Case DXPKind

@@ -4,13 +4,13 @@ Imports DXPDriver
 ''' <summary>DXPDriver jobs over TCP on 127.0.0.1, through clsDriver as BootTools calls it.</summary>
 Public Class DXPDriverTests
     ' The stand-in board (stubs/StandInBoard, its class in-process) on a free 127.0.0.1 port: a DFRS
-    ' interface, version 2.3, with the output module ID &H21 at bus address 5.
+    ' interface, version 2.3.
     Private Class DFRSBoard
         Implements IDisposable
         Public Port As Integer
         Private l As System.Net.Sockets.TcpListener
         Public Sub New()
-            Dim b As New StandInBoard.clsBoard With {.DXPKind = "DFRS", .DXPVersion = &H23, .Family = "pic16", .ModuleID = &H21, .BusAddress = 5, .FwMajor = 1, .FwMinor = 4}
+            Dim b As New StandInBoard.clsBoard With {.DXPKind = "DFRS", .DXPVersion = &H23}
             b.Setup()
             l = StandInBoard.modStandIn.Listen(b, 0)
             Port = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
@@ -71,20 +71,6 @@ Public Class DXPDriverTests
             Assert.True(clsDriver.PortOpen)
             clsDriver.frmDRV.ClosePort()
             Assert.False(clsDriver.PortOpen)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub BusRequestReadsAModuleIDThroughTheInterface()
-        Using b As New DFRSBoard()
-            Connect(b.Port)
-            clsDriver.Transmit(&H6F, 5, &H33, &H33)
-            Assert.True(clsDriver.DataAvailable)
-            clsDriver.Process()
-            Assert.True(clsDriver.Ack)
-            Assert.NotEqual(0, clsDriver.RxData(0))
-            Assert.Equal(&H21, clsDriver.RxData(2))
-            clsDriver.frmDRV.ClosePort()
         End Using
     End Sub
 

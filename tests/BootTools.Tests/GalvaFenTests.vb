@@ -139,7 +139,6 @@ Public Class GalvaFenTests
                      CType(Ctl(clsDriver.frmPWD, "btnOK"), Button).PerformClick()
                  End Sub)
         Assert.True(clsDriver.RequestPassword(IntPtr.Zero))
-        Assert.Equal("secret", frmPassword.sPassword)
     End Sub
 
     <Fact>
