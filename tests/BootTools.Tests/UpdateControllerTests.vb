@@ -10,6 +10,7 @@ Imports Xunit
 ''' the window's buttons. The image is read back from the board with clsDriver.
 ''' </summary>
 Public Class UpdateControllerTests
+    Implements IDisposable
 
     Private Const Flags = BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Messages As New List(Of String)
@@ -35,6 +36,12 @@ Public Class UpdateControllerTests
             p.Kill() : p.WaitForExit()
         End Sub
     End Class
+
+    ' Each test ends with the main window closed, so the next test class starts its own
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BootTools.My.MyProject.Forms.frm_BootTools.Close()
+        File.Delete(Path.Combine(Application.StartupPath, "BootTools.ini"))
+    End Sub
 
     Private Shared Function Data(ByVal Name As String, <CallerFilePath> Optional ByVal Src As String = "") As String
         Return Path.Combine(Path.GetDirectoryName(Src), "data", Name)
