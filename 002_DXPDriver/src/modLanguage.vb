@@ -27,7 +27,7 @@ Module modLanguage
     Public Language As Byte
 
 	'LANGUAGE STRINGS
-	Public LMsg(12) As String
+	Public LMsg(13) As String
 
 	'LANGUAGE ERRORS
 	Public Errors() As String
@@ -35,7 +35,7 @@ Module modLanguage
 	'LANGUAGE WARNINGS
 	Public Warnings() As String
 
-	Public Sub SetLanguage(ByVal file As String, ByRef f As System.Windows.Forms.Form, Optional ByRef m As System.Windows.Forms.MenuStrip = Nothing, Optional ByRef t As System.Windows.Forms.ToolStrip = Nothing, Optional ByRef c As System.Windows.Forms.ContextMenuStrip = Nothing, Optional ByRef ss As System.Windows.Forms.StatusStrip = Nothing, Optional ByRef tt As System.Windows.Forms.ToolTip = Nothing)
+	Public Sub SetLanguage(ByVal file As String, Optional ByRef f As System.Windows.Forms.Form = Nothing, Optional ByRef m As System.Windows.Forms.MenuStrip = Nothing, Optional ByRef t As System.Windows.Forms.ToolStrip = Nothing, Optional ByRef c As System.Windows.Forms.ContextMenuStrip = Nothing, Optional ByRef ss As System.Windows.Forms.StatusStrip = Nothing, Optional ByRef tt As System.Windows.Forms.ToolTip = Nothing)
         'SET LANGUAGE IF EXISTS, OTHERWISE SETS TO ENGLISH
         Dim sPath As String
         sPath = My.Application.Info.DirectoryPath & "\Language\" & file
