@@ -3,22 +3,10 @@ Imports DXPDriver
 
 ''' <summary>DXPDriver jobs over TCP on 127.0.0.1, through clsDriver as BootTools calls it.</summary>
 Public Class DXPDriverTests
-    ' The stand-in board (stubs/StandInBoard, its class in-process) on a free 127.0.0.1 port: a DFRS
-    ' interface, version 2.3.
-    Private Class DFRSBoard
-        Implements IDisposable
-        Public Port As Integer
-        Private l As System.Net.Sockets.TcpListener
-        Public Sub New()
-            Dim b As New StandInBoard.clsBoard With {.DXPKind = "DFRS", .DXPVersion = &H23}
-            b.Setup()
-            l = StandInBoard.modStandIn.Listen(b, 0)
-            Port = CType(l.LocalEndpoint, System.Net.IPEndPoint).Port
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            l.Stop()
-        End Sub
-    End Class
+    ' The stand-in board: a DFRS interface, version 2.3.
+    Private Shared Function DFRSBoard() As StandIn
+        Return New StandIn(New StandInBoard.clsBoard With {.DXPKind = "DFRS", .DXPVersion = &H23})
+    End Function
     Private Shared Function Ctl(sName As String) As Control
         Return clsDriver.frmDRV.Controls.Find(sName, True)(0)
     End Function
@@ -27,18 +15,17 @@ Public Class DXPDriverTests
     ' Returns what the dialog showed for the interface.
     Private Shared Function Connect(iPort As Integer) As String
         Dim sLabel As String = ""
-        Dim t As New Timer With {.Interval = 50}
         clsDriver.ChangeLanguage(1) : clsDriver.Initialize() : clsDriver.ComTimeout = 1000
         clsDriver.RemoteIP = "127.0.0.1" : clsDriver.RemotePort = iPort
-        AddHandler t.Tick, Sub()
-                               t.Stop()
-                               CType(Ctl("chkIP"), CheckBox).Checked = True
-                               CType(Ctl("btnID"), Button).PerformClick()
-                               sLabel = Ctl("lblInterface").Text
-                               CType(Ctl("btnClose"), Button).PerformClick()
-                           End Sub
-        t.Start()
-        clsDriver.ShowDriver()
+        Answer(Sub() clsDriver.ShowDriver(),
+               Function(f)
+                   If f IsNot clsDriver.frmDRV Then Return False
+                   CType(Ctl("chkIP"), CheckBox).Checked = True
+                   CType(Ctl("btnID"), Button).PerformClick()
+                   sLabel = Ctl("lblInterface").Text
+                   CType(Ctl("btnClose"), Button).PerformClick()
+                   Return True
+               End Function)
         Return sLabel
     End Function
 
@@ -65,7 +52,7 @@ Public Class DXPDriverTests
 
     <Fact>
     Public Sub ConnectOverTcpNamesTheInterfaceAndClosePortCloses()
-        Using b As New DFRSBoard()
+        Using b = DFRSBoard()
             Assert.Equal("DFRS - Ver. 2.3", Connect(b.Port))
             Assert.Equal("DFRS", clsDriver.DFInterface)
             Assert.True(clsDriver.PortOpen)
@@ -96,7 +83,7 @@ Public Class DXPDriverTests
 
     <Fact>
     Public Sub LoggerShowsTheFramesOnceLoggingIsOn()
-        Using b As New DFRSBoard()
+        Using b = DFRSBoard()
             Connect(b.Port)
             clsDriver.ShowLogger()
             CType(clsDriver.frmLOG.Controls.Find("chkLogging", True)(0), CheckBox).Checked = True

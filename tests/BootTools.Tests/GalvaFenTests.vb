@@ -1,50 +1,18 @@
 Imports Xunit
 Imports GalvaFen
 
-''' <summary>The stand-in board (stubs/StandInBoard) on a free 127.0.0.1 port, for the GalvaFen tests.</summary>
-Public Class GalvaFenBoard
-    Implements IDisposable
-    Public ReadOnly Port As Integer
-    Private ReadOnly oProc As Process
-    Public Sub New()
-        Port = FreePort()
-        Dim si As New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "StandInBoard.exe") & """ --port " & Port &
-            " --family pic18 --id 1 --addr 5 --ident TESTDEVICE --s MCP4 --ver 1.2 --fw 4.10 --password secret") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        oProc = Process.Start(si)
-        oProc.StandardOutput.ReadLine()     'listening
-    End Sub
-    Public Shared Function FreePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start() : FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
-    End Function
-    Public Sub Dispose() Implements IDisposable.Dispose
-        oProc.Kill() : oProc.WaitForExit()
-    End Sub
-End Class
-
 ''' <summary>GalvaFen driver jobs, through clsDriver as BootTools calls it.</summary>
 Public Class GalvaFenTests
-    Implements IClassFixture(Of GalvaFenBoard), IDisposable
-    Private ReadOnly Board As GalvaFenBoard
-
-    Public Sub New(b As GalvaFenBoard)
-        Board = b
-    End Sub
+    Implements IDisposable
+    Private ReadOnly Board As New StandIn(New StandInBoard.clsBoard With {.Family = "pic18", .ModuleID = 1, .BusAddress = 5, .IdentText = "TESTDEVICE",
+                                          .SText = "MCP4", .CoMajor = 1, .CoMinor = 2, .FwMajor = 4, .FwMinor = 10, .Password = "secret"})
     Public Sub Dispose() Implements IDisposable.Dispose
-        clsDriver.frmDRV.ClosePort()
+        Board.Dispose()
     End Sub
 
     Private Shared Function Ctl(f As Form, sName As String) As Control
         Return f.Controls.Find(sName, True)(0)
     End Function
-    ' Runs a once the next dialog is up (a user's clicks)
-    Private Shared Sub OnDialog(a As Action)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               t.Stop() : a()
-                           End Sub
-        t.Start()
-    End Sub
     ' As BootTools sets the driver up at start, then the user ticks "Use IP Address"
     Private Shared Sub Connect(iPort As Integer)
         clsDriver.Initialize() : clsDriver.SlaveAddress = "5"
@@ -74,12 +42,14 @@ Public Class GalvaFenTests
         clsDriver.Initialize() : clsDriver.SlaveAddress = "5"
         clsDriver.RemoteIPInterface = "Webcon" : clsDriver.RemoteIPInterface = "Other"
         clsDriver.RemoteIP = "127.0.0.1" : clsDriver.RemotePort = Board.Port
-        OnDialog(Sub()
-                     CType(Ctl(clsDriver.frmDRV, "chkIP"), CheckBox).Checked = True   'the user ticks "Use IP Address"
-                     sID = Ctl(clsDriver.frmDRV, "lblID").Text & " " & Ctl(clsDriver.frmDRV, "lblInterface").Text
-                     CType(Ctl(clsDriver.frmDRV, "btnClose"), Button).PerformClick()
-                 End Sub)
-        clsDriver.ShowDriver()
+        Answer(Sub() clsDriver.ShowDriver(),
+               Function(f)
+                   If f IsNot clsDriver.frmDRV Then Return False
+                   CType(Ctl(f, "chkIP"), CheckBox).Checked = True   'the user ticks "Use IP Address"
+                   sID = Ctl(f, "lblID").Text & " " & Ctl(f, "lblInterface").Text
+                   CType(Ctl(f, "btnClose"), Button).PerformClick()
+                   Return True
+               End Function)
         Assert.Equal("TESTDEVICE FW. 4.A : 1.2", sID)
         Assert.True(clsDriver.PortOpen) : Assert.True(clsDriver.ComOnLine)
         Assert.Equal(1, clsDriver.IDDevice)
@@ -91,21 +61,20 @@ Public Class GalvaFenTests
     Public Sub ConnectToAPortWithNoBoardShowsTheMessageAndStaysClosed()
         Dim sCaption As String = Nothing
         clsDriver.ChangeLanguage(1)
-        OnDialog(Sub()
-                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                         If TypeName(f).Contains("MessageBox") Then sCaption = f.Text : f.Close()
-                     Next
-                 End Sub)
-        Connect(GalvaFenBoard.FreePort())
+        Answer(Sub() Connect(FreePort()),
+               Function(f)
+                   If Not TypeName(f).Contains("MessageBox") Then Return False
+                   sCaption = f.Text : f.Close()
+                   Return True
+               End Function)
         Assert.Equal("GalvaFen", sCaption)
         Assert.False(clsDriver.PortOpen) : Assert.False(clsDriver.RemoteIPEnabled)
     End Sub
 
     <Fact>
     Public Sub ABoardThatStopsAnsweringTimesOutAndDropsTheLink()
-        Dim b As New GalvaFenBoard
-        Connect(b.Port) : Assert.True(clsDriver.ComOnLine)
-        b.Dispose()
+        Connect(Board.Port) : Assert.True(clsDriver.ComOnLine)
+        Board.Dispose()
         clsDriver.ReadIRAM(8) : clsDriver.Send(IntPtr.Zero)
         Assert.False(clsDriver.Answer)
         Assert.False(clsDriver.ComOnLine) : Assert.False(clsDriver.PortOpen)
@@ -115,15 +84,16 @@ Public Class GalvaFenTests
     Public Sub SettingsDialogReadsTheBoardAndWritesItBack()
         Dim sIP As String = Nothing
         Connect(Board.Port)
-        OnDialog(Sub()
-                     Dim f As Form = clsDriver.frmSET
-                     CType(Ctl(f, "btnRead"), Button).PerformClick()
-                     sIP = Ctl(f, "txtIP0").Text & "." & Ctl(f, "txtIP3").Text & ":" & Ctl(f, "txtPort1").Text
-                     Ctl(f, "txtIP3").Text = "77" : Ctl(f, "txtPort1").Text = "8080"
-                     CType(Ctl(f, "btnWrite"), Button).PerformClick()
-                     CType(Ctl(f, "btnClose"), Button).PerformClick()
-                 End Sub)
-        clsDriver.ShowSetting()
+        Answer(Sub() clsDriver.ShowSetting(),
+               Function(f)
+                   If f IsNot clsDriver.frmSET Then Return False
+                   CType(Ctl(f, "btnRead"), Button).PerformClick()
+                   sIP = Ctl(f, "txtIP0").Text & "." & Ctl(f, "txtIP3").Text & ":" & Ctl(f, "txtPort1").Text
+                   Ctl(f, "txtIP3").Text = "77" : Ctl(f, "txtPort1").Text = "8080"
+                   CType(Ctl(f, "btnWrite"), Button).PerformClick()
+                   CType(Ctl(f, "btnClose"), Button).PerformClick()
+                   Return True
+               End Function)
         Assert.Equal("10.2:1001", sIP)
         clsDriver.sIRAMAddress = &H7FFF00 : clsDriver.ReadIRAM(12) : Assert.True(Exchange())
         Assert.Equal(77, clsDriver.gsIRAM(3))
@@ -134,11 +104,15 @@ Public Class GalvaFenTests
     <Fact>
     Public Sub RequestPasswordAsksTheUserAndTheBoardAccepts()
         Connect(Board.Port)
-        OnDialog(Sub()
-                     Ctl(clsDriver.frmPWD, "txtPassword").Text = "secret"
-                     CType(Ctl(clsDriver.frmPWD, "btnOK"), Button).PerformClick()
-                 End Sub)
-        Assert.True(clsDriver.RequestPassword(IntPtr.Zero))
+        Dim bOK As Boolean
+        Answer(Sub() bOK = clsDriver.RequestPassword(IntPtr.Zero),
+               Function(f)
+                   If f IsNot clsDriver.frmPWD Then Return False
+                   Ctl(f, "txtPassword").Text = "secret"
+                   CType(Ctl(f, "btnOK"), Button).PerformClick()
+                   Return True
+               End Function)
+        Assert.True(bOK)
     End Sub
 
     <Fact>

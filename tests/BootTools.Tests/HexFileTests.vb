@@ -1,64 +1,13 @@
 Imports System.IO
-Imports System.Reflection
-Imports System.Runtime.CompilerServices
 Imports BootTools
 Imports Xunit
 
 ''' <summary>
 ''' File > Open, New, the recent files and the memory grids, through the main window's own menu
-''' items. A timer answers the open dialog with a file of data\ (or cancels it) and closes each
+''' items. UserRun's timer answers the open dialog with a file of data\ (or cancels it) and closes each
 ''' message box, keeping its text. Each test starts the main window and ends by closing it.
 ''' </summary>
 Public Class HexFileTests
-    Implements IDisposable
-
-    Private Const Flags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private Shared ReadOnly Messages As New List(Of String)
-    Private Shared FileToOpen As String
-
-    Private Shared Function Data(ByVal Name As String, <CallerFilePath> Optional ByVal Src As String = "") As String
-        Return Path.Combine(Path.GetDirectoryName(Src), "data", Name)
-    End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        BootTools.My.MyProject.Forms.frm_BootTools.Close()
-        File.Delete(Path.Combine(Application.StartupPath, "BootTools.ini"))
-    End Sub
-
-    Private Shared Function Main() As frm_BootTools
-        Dim f = BootTools.My.MyProject.Forms.frm_BootTools
-        If Not f.Visible Then f.Show()
-        Return f
-    End Function
-
-    ''' <summary>Runs Act while the timer answers the dialogs it opens.</summary>
-    Private Shared Sub Answer(ByVal Act As Action)
-        Messages.Clear()
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, AddressOf Answer_Tick
-            t.Start()
-            Act()
-        End Using
-    End Sub
-
-    Private Shared Sub Answer_Tick(sender As Object, e As EventArgs)
-        For Each f As Form In Application.OpenForms
-            If f.GetType().Name = "MessageBoxForm" Then
-                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Flags).GetValue(f)))
-                f.Close()
-                Exit For
-            ElseIf f.GetType().FullName = "System.Windows.Forms.CommonDialog+DialogForm" Then
-                Dim dlg = Main().dlg_OpenFile
-                If FileToOpen Is Nothing Then
-                    CType(GetType(FileDialog).GetField("cancelButton", Flags).GetValue(dlg), Button).PerformClick()
-                Else
-                    CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(dlg), Control).Text = FileToOpen
-                    CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(dlg), Button).PerformClick()
-                End If
-                Exit For
-            End If
-        Next
-    End Sub
 
     ''' <summary>File > Open... with Name chosen in the dialog (Nothing: Cancel).</summary>
     Private Shared Sub OpenWithMenu(ByVal Name As String)
@@ -68,19 +17,6 @@ Public Class HexFileTests
 
     Private Shared Sub NewWithMenu()
         Answer(Sub() Main().smnu_New.PerformClick())
-    End Sub
-
-    ''' <summary>Module > Domino > type > Name.</summary>
-    Private Shared Sub SelectDomino(ByVal Name As String)
-        For Each TypeItem As ToolStripMenuItem In Main().smnu_Domino.DropDownItems
-            For Each ModItem As ToolStripItem In TypeItem.DropDownItems
-                If ModItem.Text = Name Then
-                    Answer(Sub() ModItem.PerformClick())
-                    Return
-                End If
-            Next
-        Next
-        Throw New ArgumentException(Name)
     End Sub
 
     ''' <summary>The address box over the flash grid: Address typed, then Enter.</summary>
@@ -111,7 +47,7 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub EachFamilyShowsItsBytesAtTheirAddresses()
-        SelectDomino("DFTOUCH")             ' PIC18: byte addresses, type-04 upper word 0001
+        PickModule(Main().smnu_Domino, "DFTOUCH")             ' PIC18: byte addresses, type-04 upper word 0001
         EndOfLineTestMode = True            ' /ENDOFLINETEST: EEPROM at F00000, fuses at 300000
         OpenWithMenu("DFTOUCH10.hex")
         Assert.Empty(Messages)
@@ -121,7 +57,7 @@ Public Class HexFileTests
         Assert.Equal({"F00000", "DE", "AD"}, {Main().dgv_EEpromMemory.Rows(0).HeaderCell.Value, Main().dgv_EEpromMemory.Item(0, 0).Value, Main().dgv_EEpromMemory.Item(1, 0).Value})
         Assert.Equal({"300000", "01"}, {Main().dgv_FuseMemory.Item(0, 0).Value, Main().dgv_FuseMemory.Item(1, 0).Value})
 
-        SelectDomino("DFCP4 MAIN CONTROLLER")   ' PIC24: 2 addresses and 4 bytes an instruction
+        PickModule(Main().smnu_Domino, "DFCP4 MAIN CONTROLLER")   ' PIC24: 2 addresses and 4 bytes an instruction
         OpenWithMenu("Dfcp410.hex")
         Assert.Empty(Messages)
         GoToAddress("1000")
@@ -129,7 +65,7 @@ Public Class HexFileTests
         Assert.Equal("030201", Cell(0, 0))
         Assert.Equal("060504", Cell(1, 0))
 
-        SelectDomino("WEBS")                ' PIC32: 1D00_0000 is offset 0
+        PickModule(Main().smnu_Domino, "WEBS")                ' PIC32: 1D00_0000 is offset 0
         OpenWithMenu("webs10.hex")
         Assert.Empty(Messages)
         GoToAddress("1D002000")
@@ -200,7 +136,7 @@ Public Class HexFileTests
 
     <Fact>
     Public Sub ParserReadsDataEndAndExtendedLinearRecordsAndRefusesSegmentRecords()
-        SelectDomino("DFTOUCH")
+        PickModule(Main().smnu_Domino, "DFTOUCH")
         FullPath = Data("DFTOUCH11.hex")
         Assert.True(OpenHexFileFlash())
         Assert.Equal(New Byte() {&H11, &H22, &HFF}, {FlashMemory(&H600), FlashMemory(&H601), FlashMemory(&H602)})
@@ -224,13 +160,13 @@ Public Class HexFileTests
         Assert.False(File_Open)
         Assert.DoesNotContain("df4i3", Main().Text)
 
-        SelectDomino("DFCP4 MAIN CONTROLLER")
+        PickModule(Main().smnu_Domino, "DFCP4 MAIN CONTROLLER")
         OpenWithMenu("Dfcp411.hex")
         Assert.Equal({String_Errors(6)}, Messages)
         Assert.False(File_Open)
         Assert.DoesNotContain("Dfcp411", Main().Text)
 
-        SelectDomino("DFTOUCH")             ' /ENDOFLINETEST: the refused file's EEPROM is not read
+        PickModule(Main().smnu_Domino, "DFTOUCH")             ' /ENDOFLINETEST: the refused file's EEPROM is not read
         EndOfLineTestMode = True
         OpenWithMenu("DFTOUCH10.hex")
         OpenWithMenu("DFTOUCH13.hex")

@@ -4,37 +4,9 @@ Imports Xunit
 
 ''' <summary>
 ''' Options > Language, Help > About and Release Notes, the error dialog and the boot-log viewer,
-''' through the main window's own menu items and events. A timer answers the dialog each job opens.
+''' through the main window's own menu items and events. UserRun's timer answers the dialog each job opens.
 ''' </summary>
 Public Class LanguageHelpTests
-
-    Private Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-
-    Private Shared Function Main() As frm_BootTools
-        Dim f = BootTools.My.MyProject.Forms.frm_BootTools
-        If Not f.Visible Then f.Show()
-        Return f
-    End Function
-
-    ''' <summary>Runs Act while a timer offers every open form to Ans; Act must get at least one answer.</summary>
-    Private Shared Sub Answer(ByVal Act As Action, ByVal Ans As Func(Of Form, Boolean))
-        Dim Done As Boolean = False
-        Using t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.Visible AndAlso Ans(f) Then Done = True : Exit For
-                                   Next
-                               End Sub
-            t.Start()
-            Act()
-            Dim Limit = Date.Now.AddSeconds(10)
-            Do While Not Done AndAlso Date.Now < Limit
-                Application.DoEvents()
-                Threading.Thread.Sleep(10)
-            Loop
-        End Using
-        Assert.True(Done)
-    End Sub
 
     ''' <summary>Options > Language, one option clicked, then Close.</summary>
     Private Shared Sub ChooseWithMenu(ByVal Opt As Func(Of frm_Language, RadioButton))
@@ -54,8 +26,6 @@ Public Class LanguageHelpTests
 
     <Fact>
     Public Sub LanguageTranslatesMenusMessagesModuleMenusAndDriversAndSurvivesARestart()
-        Dim Ini = Application.StartupPath & "\BootTools.ini"
-        Dim OldIni = If(File.Exists(Ini), File.ReadAllText(Ini), Nothing)
         Try
             ChooseWithMenu(Function(l) l.opt_Ger)
             Assert.Equal("Datei", Main().mnu_File.Text)
@@ -70,8 +40,6 @@ Public Class LanguageHelpTests
             Assert.Equal("Datei", Main().mnu_File.Text)
         Finally
             ChooseWithMenu(Function(l) l.opt_Eng)
-            Main().Close()
-            If OldIni Is Nothing Then File.Delete(Ini) Else File.WriteAllText(Ini, OldIni)
         End Try
     End Sub
 
@@ -115,6 +83,7 @@ Public Class LanguageHelpTests
     Public Sub AnErrorOnTheUIThreadOpensTheErrorDialogWhoseCopyAndContinueWork()
         Dim Report As String = Nothing
         Dim Ctl As New Thrower
+        Main()                                  ' its Form_Load hands the UI thread's errors to the dialog
         Answer(Sub() Ctl.Post(),
                Function(f)
                    Dim h = TryCast(f, frm_ErrorHandler)

@@ -13,25 +13,12 @@ Public Class WebconTests
     ' Ticks cb; a message box that the connection raises (e.g. a refused certificate) is closed and
     ' fails the test instead of blocking the run
     Private Shared Sub Tick(cb As CheckBox)
-        Dim sMsg As String = Nothing
-        Using t As New Timer With {.Interval = 100}
-            AddHandler t.Tick, Sub()
-                                   For Each f As Form In Application.OpenForms
-                                       If f.GetType().Name = "MessageBoxForm" Then
-                                           sMsg = CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))
-                                           f.Close() : Exit For
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            cb.Checked = True
-        End Using
-        Assert.Null(sMsg)
+        Answer(Sub() cb.Checked = True)
+        Assert.Empty(Messages)
     End Sub
     ' The board behind the stand-in gateway, on a free 127.0.0.1 port
     Private Shared Function Gateway(b As clsBoard, ByRef iPort As Integer) As Net.Sockets.TcpListener
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start() : iPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+        iPort = FreePort()
         b.Setup()
         Return modWebcon.ListenWebcon(b, iPort)
     End Function
