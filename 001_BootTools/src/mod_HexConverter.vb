@@ -203,6 +203,7 @@ Module mod_HexConverter
                     Next
                 Next
             End If
+            .Invalidate() ' Mono repaints only the changed cells, not their row headers
         End With
         Return Aus
 
@@ -282,6 +283,7 @@ Module mod_HexConverter
                     Next
                 Next
             End If
+            .Invalidate() ' Mono repaints only the changed cells, not their row headers
         End With
         Return Aus
 
