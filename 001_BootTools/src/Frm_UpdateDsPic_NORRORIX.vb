@@ -158,6 +158,7 @@ Public Class Frm_UpdateDsPic_NORRORIX
                 ' request password
                 'if do not get a good password quit	
                 If RequestPassword(Me.Handle) = False Then
+                    SetUnlock(Me.Handle)
                     Exit Sub
                 End If
                 ' request password must occur before be cause hsyco need to be banked 
@@ -233,6 +234,7 @@ Public Class Frm_UpdateDsPic_NORRORIX
                 EnableButtonsHsyco()
             Else
                 'if do not get a good password quit
+                SetUnlock(Me.Handle)
                 Exit Sub
             End If
         End If
@@ -450,15 +452,15 @@ Public Class Frm_UpdateDsPic_NORRORIX
     Private Sub TxtStartAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartAdd.LostFocus
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H300UI Then
             'blocks of 32 instructions
-            StartAdd = GenerateStartAdd(CInt("&H" & txtStartAdd.Text), 64, 1)
+            StartAdd = GenerateStartAdd(CInt("&H0" & txtStartAdd.Text), 64, 1)
             txtStartAdd.Text = Hex$(StartAdd)
         ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H700UI Then
             'blocks of 64 instructions
-            StartAdd = GenerateStartAdd((CInt("&H" & txtStartAdd.Text) * 2), 64, 2)
+            StartAdd = GenerateStartAdd((CInt("&H0" & txtStartAdd.Text) * 2), 64, 2)
             txtStartAdd.Text = Hex$(StartAdd \ 2)
         ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H800UI Then
             'blocks of 512 instructions
-            StartAdd = GenerateStartAdd((CInt("&H" & txtStartAdd.Text) * 2), 1024, 2)
+            StartAdd = GenerateStartAdd((CInt("&H0" & txtStartAdd.Text) * 2), 1024, 2)
             txtStartAdd.Text = Hex$(StartAdd \ 2)
         End If
     End Sub
@@ -476,6 +478,7 @@ Public Class Frm_UpdateDsPic_NORRORIX
     ''' the start box. Only the &amp;H300 to &amp;H6FF range passes True to GenerateStopAdd.
     ''' </summary>
     Private Sub TxtStopAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStopAdd.LostFocus
+        If txtStopAdd.Text = "" Then Exit Sub
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H300UI Then
             'blocks of 32 instructions
             StopAdd = GenerateStopAdd(CInt("&H" & txtStopAdd.Text), 64, 1, False)
