@@ -54,25 +54,26 @@ Public Class frm_AllInOneSetDateHour
 
 #Region "Timer delay click button"
     Private Sub tmr_PcTimeAndDate_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr_PcTimeAndDate.Tick
+        Dim dtNow As Date = Date.Now
         ' ora
-        lbl_PcTime.Text = String.Format("{0:00}", Date.Now.Hour) & ":" & _
-                          String.Format("{0:00}", Date.Now.Minute) & ":" & _
-                          String.Format("{0:00}", Date.Now.Second)
+        lbl_PcTime.Text = String.Format("{0:00}", dtNow.Hour) & ":" & _
+                          String.Format("{0:00}", dtNow.Minute) & ":" & _
+                          String.Format("{0:00}", dtNow.Second)
 
         'data
 
-        lbl_PcDate.Text = String.Format("{0:00}", Date.Now.Day) & "/" & _
-                          String.Format("{0:00}", Date.Now.Month) & "/" & _
-                          String.Format("{0:0000}", Date.Now.Year)
+        lbl_PcDate.Text = String.Format("{0:00}", dtNow.Day) & "/" & _
+                          String.Format("{0:00}", dtNow.Month) & "/" & _
+                          String.Format("{0:0000}", dtNow.Year)
 
-        Date_Hour = Date.Now.Hour
-        Date_Minute = Date.Now.Minute
-        Date_Second = Date.Now.Second
-        Date_Day = Date.Now.Day
-        Date_Month = Date.Now.Month
-        Date_Year = Date.Now.Year
+        Date_Hour = dtNow.Hour
+        Date_Minute = dtNow.Minute
+        Date_Second = dtNow.Second
+        Date_Day = dtNow.Day
+        Date_Month = dtNow.Month
+        Date_Year = dtNow.Year
         ' DayOfWeek counts Sunday as 0 and Saturday as 6.
-        Date_DayOfWeek = Date.Now.DayOfWeek
+        Date_DayOfWeek = dtNow.DayOfWeek
     End Sub
 
     Private Sub tmr_UpdateRTCC_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr_UpdateRTCC.Tick
