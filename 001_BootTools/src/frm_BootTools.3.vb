@@ -322,6 +322,7 @@ Partial Public Class frm_BootTools
                 ' the ini file.
                 FlashMemory = FlashMemoryMirror
                 EepromMemory = EepromMemoryMirror
+                FuseMemory = FuseMemoryMirror
                 MsgBox(String_Errors(6) & vbCrLf & String_Errors(8) & FileName & vbCrLf & String_Errors(9) & SelectedMod.Module_Structure.Module_FileName & "XX.HEX", MsgBoxStyle.Exclamation, String_Errors(0))
             End If
 
