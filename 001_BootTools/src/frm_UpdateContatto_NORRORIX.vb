@@ -425,6 +425,9 @@ Public Class frm_UpdateContatto_NORRORIX
                             FwRevString &= String_Warnings(44)
 
                         End If
+                    Else
+                        FwRevString &= String_Warnings(44)
+
                     End If
                 Else
                     If mod_BootContatto_NORRORIX.ValidateFLASH(True, Me.Handle) Then
@@ -486,6 +489,7 @@ Public Class frm_UpdateContatto_NORRORIX
         e.Handled = True
     End Sub
     Private Sub TxtStartAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartAdd.LostFocus
+        If txtStartAdd.Text.Length = 0 Then txtStartAdd.Text = Hex(StartAdd)
         ' Codes below 512 pass 4 and codes 512-767 pass 64. For codes of 768 and above, the typed
         ' text and StartAdd are left unchanged.
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 512 Then
@@ -509,6 +513,7 @@ Public Class frm_UpdateContatto_NORRORIX
         e.Handled = True
     End Sub
     Private Sub TxtStopAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStopAdd.LostFocus
+        If txtStopAdd.Text.Length = 0 Then txtStopAdd.Text = Hex(StopAdd - 1)
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 512 Then
             StopAdd = GenerateStopAdd("&H" & txtStopAdd.Text, 4, 1, False)
             ' The box again shows StopAdd - 1, the last included address.
