@@ -256,6 +256,7 @@ Public Class frm_UpdateDomino_DXP
     End Sub
 
     Private Sub txtStartAdd_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtStartAdd.LostFocus
+        If txtStartAdd.Text.Length = 0 Then txtStartAdd.Text = Hex(StartAdd)
         ' StartAdd is rounded to 4 for PIC_Code below &H200 and to 64 below &H300. For higher
         ' codes StartAdd and the text are left unchanged.
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then
@@ -281,6 +282,7 @@ Public Class frm_UpdateDomino_DXP
     End Sub
 
     Private Sub txtStopAdd_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtStopAdd.LostFocus
+        If txtStopAdd.Text.Length = 0 Then txtStopAdd.Text = Hex(StopAdd - 1)
         If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H200 Then
             '1 to 4 pages
             'Do not add an extra page to the update
