@@ -75,10 +75,13 @@ Public Class frm_UpdatePIC24F_NORRORIX
    ''' here.
    ''' </summary>
    Private Sub TxtStartAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartAdd.LostFocus
-      If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1024 Then
-         StartAdd = GenerateStartAdd(CInt("&H" & txtStartAdd.Text) * 2, 1024, 2)
+      Dim AddValue As Integer
+      If Not Integer.TryParse(txtStartAdd.Text, System.Globalization.NumberStyles.HexNumber, Nothing, AddValue) Then
+         ' Not a hex number: the previous StartAdd is kept.
+      ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1024 Then
+         StartAdd = GenerateStartAdd(AddValue * 2, 1024, 2)
       ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code >= 1280 AndAlso SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1536 Then
-         StartAdd = GenerateStartAdd(CInt("&H" & txtStartAdd.Text) * 2, 2048, 2)
+         StartAdd = GenerateStartAdd(AddValue * 2, 2048, 2)
       End If
       txtStartAdd.Text = Hex(StartAdd \ 2)
    End Sub
@@ -93,10 +96,13 @@ Public Class frm_UpdatePIC24F_NORRORIX
    End Sub
 
    Private Sub TxtStopAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStopAdd.LostFocus
-      If SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1024 Then
-         StopAdd = GenerateStopAdd(CInt("&H" & txtStopAdd.Text) * 2, 1024, 2, False)
+      Dim AddValue As Integer
+      If Not Integer.TryParse(txtStopAdd.Text, System.Globalization.NumberStyles.HexNumber, Nothing, AddValue) Then
+         ' Not a hex number: the previous StopAdd is kept.
+      ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1024 Then
+         StopAdd = GenerateStopAdd(AddValue * 2, 1024, 2, False)
       ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code >= 1280 AndAlso SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < 1536 Then
-         StopAdd = GenerateStopAdd(CInt("&H" & txtStopAdd.Text) * 2, 2048, 2, False)
+         StopAdd = GenerateStopAdd(AddValue * 2, 2048, 2, False)
       End If
       ' After an edit the box shows one word below half of StopAdd, not the masked value used on
       ' Load. For example, StopAdd &H2000 shows as FFF.
