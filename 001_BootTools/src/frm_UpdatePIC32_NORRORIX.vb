@@ -273,10 +273,15 @@ Public Class frm_UpdatePIC32_NORRORIX
     End Sub
 
     Private Sub txtStartAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStartAdd.LostFocus
-        ' The text is in 4-byte word units: "400" becomes byte address &H1000, and the box shows
-        ' StartAdd \ 4.
-        StartAdd = GenerateStartAdd(CInt("&H" & txtStartAdd.Text) * 4, 4096, 4)
-        txtStartAdd.Text = Hex$(StartAdd \ 4)
+        ' The text is a byte address, the same form the box shows at load. Both boxes align to
+        ' 512-byte rows (128 words), which keep the loaded range: the user start and the row
+        ' before the validation row. An empty box keeps StartAdd.
+        If txtStartAdd.Text = "" Then
+            txtStartAdd.Text = Hex$(StartAdd)
+            Exit Sub
+        End If
+        StartAdd = GenerateStartAdd(CInt("&H" & txtStartAdd.Text), 128, 4)
+        txtStartAdd.Text = Hex$(StartAdd)
     End Sub
 
     Private Sub txt_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles txtStartAdd.MouseDown, txtStopAdd.MouseDown
@@ -297,10 +302,14 @@ Public Class frm_UpdatePIC32_NORRORIX
     End Sub
 
     Private Sub txtStopAdd_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtStopAdd.LostFocus
-        StopAdd = GenerateStopAdd(CInt("&H" & txtStopAdd.Text) * 4, 4096, 4, False)
-        ' The box shows the stop as a word address three below StopAdd \ 4, e.g. StopAdd &H1000
-        ' shows 3FD.
-        txtStopAdd.Text = Hex$(StopAdd \ 4 - 3)
+        If txtStopAdd.Text = "" Then
+            txtStopAdd.Text = Hex$(StopAdd And &HFFFFFFFC)
+            Exit Sub
+        End If
+        StopAdd = GenerateStopAdd(CInt("&H" & txtStopAdd.Text), 128, 4, False)
+        ' The box shows the stop as a byte address aligned down to a 4-byte boundary, as at load,
+        ' e.g. StopAdd &H1FFF shows 1FFC.
+        txtStopAdd.Text = Hex$(StopAdd And &HFFFFFFFC)
     End Sub
 
 #End Region

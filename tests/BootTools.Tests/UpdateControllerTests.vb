@@ -61,6 +61,11 @@ Public Class UpdateControllerTests
         Using New StandIn(New clsBoard With {.Family = "pic32", .ModuleID = &HDF, .IdentText = "WEBS", .SText = "WEBS"})
             OpenAndProgram(Main().smnu_Domino, "WEBS", "webs15.hex")
             Dim w = BootTools.My.MyProject.Forms.frm_UpdatePIC32_NORRORIX
+            ' The focus passes through the two address boxes unedited: the range stays as loaded
+            For Each Box In {w.txtStartAdd, w.txtStopAdd}
+                GetType(frm_UpdatePIC32_NORRORIX).GetMethod(Box.Name & "_LostFocus", Flags).Invoke(w, {Box, EventArgs.Empty})
+            Next
+            Assert.Equal({"2000", "7FDFC"}, {w.txtStartAdd.Text, w.txtStopAdd.Text})
             IdActivateProgram(w, "FW Version: 1.0  -  IP Address: 10.0.0.2")
             ' offset 0x2000: the 16 bytes of the file; offset 0x7FFF0: the validation words
             Assert.Equal(Enumerable.Range(&H11, 16).Select(Function(x) CByte(x)).ToArray(), ReadBack("M"c, &H2000, 16))
