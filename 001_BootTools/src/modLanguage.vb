@@ -174,6 +174,7 @@ Module modLanguage
         ' Without a byte order mark the file is decoded with the system ANSI code page, so it must
         ' be saved in the code page of the machine running the tool.
         sr = New StreamReader(FileName, System.Text.Encoding.Default)
+        Try
         If f Is Nothing Then
             ' Search [LMsg]
             formname = "[LMsg]"
@@ -350,6 +351,9 @@ line_continue:
                 Loop Until buffer Is Nothing
             End If
         Loop Until buffer Is Nothing
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
 End Module
