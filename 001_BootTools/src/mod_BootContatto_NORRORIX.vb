@@ -536,8 +536,8 @@ Module mod_BootContatto_NORRORIX
                                             Next FlashCounter
                                         ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H300 Then
                                             For FlashCounter = 0 To SelectedMod.Module_Structure.FlashByteRead - 1 Step 2
-                                                FlashMemory(Pointer + FlashCounter + 1) = Buffer_RX(FlashCounter + 4)
-                                                FlashMemory(Pointer + FlashCounter + 0) = Buffer_RX(FlashCounter + 5)
+                                                FlashMemory(Pointer + FlashCounter + 0) = Buffer_RX(FlashCounter + 4)
+                                                FlashMemory(Pointer + FlashCounter + 1) = Buffer_RX(FlashCounter + 5)
                                             Next FlashCounter
                                         End If
                                         ' Success leaves the retry loop. Every failed attempt adds
@@ -584,7 +584,7 @@ Module mod_BootContatto_NORRORIX
                     ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H300 Then
                         Pointer += SelectedMod.Module_Structure.FlashByteRead
                     End If
-                Loop While Pointer <= StopAdd
+                Loop While Pointer < StopAdd
                 .pbStatus.Value = 100
                 .lblStatus.Text = String_Warnings(22)
                 Return True
