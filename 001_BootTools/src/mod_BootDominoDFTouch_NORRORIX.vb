@@ -135,6 +135,12 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Next
 
+            If I > 2 Then
+                FwRevString = SelectedMod.Module_Structure.Module_Name &
+                    " (" & String_Errors(12) & " Prev. FW Ver. #.#) ---> "
+                Return (False)
+            End If
+
             Frm = Nothing
             Return True
 
@@ -206,6 +212,8 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Next
 
+            If J > 2 Then Return (False)
+
             Frm = Nothing
             Return True
 
@@ -273,6 +281,8 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Next
 
+            If I > 2 Then Return (False)
+
             Frm = Nothing
             Return True
 
@@ -307,7 +317,7 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Frm.pbStatus.Value = 0
             Frm.lblStatus.Text = (String_Warnings(28)) & _
-                String.Format("{0:X6}", Hex(Pointer))
+                String.Format("{0:X6}", Pointer)
 
             Buffer_TX(0) = &H0
             Buffer_TX(1) = CMD_WRITE_FLASH_PIC18F  ' "l"
@@ -388,10 +398,10 @@ Module mod_BootDominoDFTouch_NORRORIX
 
                                 If Validate = False Then
                                     Frm.lblStatus.Text = (String_Errors(18)) & _
-                                        String.Format("{0:X6}", Hex(Pointer))
+                                        String.Format("{0:X6}", Pointer)
                                 Else
                                     Frm.lblStatus.Text = (String_Errors(21)) & _
-                                        String.Format("{0:X6}", Hex(Pointer))
+                                        String.Format("{0:X6}", Pointer)
                                 End If
                                 Return (False)
 
@@ -412,6 +422,10 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Next
 
+            If I > 2 Then
+                Frm.lblStatus.Text = (String_Warnings(2))
+                Return (False)
+            End If
 
             If Validate = False Then
 
@@ -455,7 +469,7 @@ Module mod_BootDominoDFTouch_NORRORIX
 
             Frm.pbStatus.Value = 0
 
-            Frm.lblStatus.Text = ("Reading: 0x" & String.Format("{0:X6}", Hex(StartAdd)))
+            Frm.lblStatus.Text = ("Reading: 0x" & String.Format("{0:X6}", StartAdd))
 
             ' Do...Loop While sends at least one page even when StartAdd >= StopAdd. The last page
             ' is sent full size, so FlashMemory must extend to the end of that page past StopAdd.
@@ -481,7 +495,7 @@ Module mod_BootDominoDFTouch_NORRORIX
                 ' give 0x4000 / 0x8000 = 50.
                 Frm.pbStatus.Value = CInt(100 * (Pointer - StartAdd) / (StopAdd - StartAdd))
 
-                Frm.lblStatus.Text = ("Program: 0x" & String.Format("{0:X6}", Hex(Pointer)))
+                Frm.lblStatus.Text = ("Program: 0x" & String.Format("{0:X6}", Pointer))
 
                 ' A page is retried up to three times. The next page starts only after this one is
                 ' confirmed.
@@ -520,7 +534,7 @@ Module mod_BootDominoDFTouch_NORRORIX
 
                                 If I = 2 Then
                                     Frm.lblStatus.Text = (String_Errors(14)) & _
-                                                        String.Format("{0:X6}", Hex(Pointer))
+                                                        String.Format("{0:X6}", Pointer)
                                     Return (False)
                                 End If
 
@@ -538,6 +552,10 @@ Module mod_BootDominoDFTouch_NORRORIX
 
                 Next I
 
+                If I > 2 Then
+                    Frm.lblStatus.Text = (String_Warnings(2))
+                    Return (False)
+                End If
 
                 ' FlashByteWrite must be above zero, or Pointer never reaches StopAdd.
                 Pointer = Pointer + SelectedMod.Module_Structure.FlashByteWrite
@@ -581,7 +599,7 @@ Module mod_BootDominoDFTouch_NORRORIX
         Try
             Frm.pbStatus.Value = 0
             Frm.lblStatus.Text = (String_Warnings(23)) & _
-                                 String.Format("{0:X6}", Hex(StartAdd))
+                                 String.Format("{0:X6}", StartAdd)
 
             Do
 
@@ -597,7 +615,7 @@ Module mod_BootDominoDFTouch_NORRORIX
                 Frm.pbStatus.Value = CInt(100 * (Pointer - StartAdd) / (StopAdd - StartAdd))
 
                 Frm.lblStatus.Text = (String_Warnings(24)) & _
-                                     String.Format("{0:X6}", Hex(Pointer))
+                                     String.Format("{0:X6}", Pointer)
 
                 For I = 0 To 2
                     clsDriver.SendGeneric(frm_Handle, Buffer_TX, Buffer_TX.Length)
@@ -639,7 +657,7 @@ Module mod_BootDominoDFTouch_NORRORIX
                                         FlashMemory((Pointer + J) + 1) <> Buffer_RX(J + 4) Then
 
                                             Frm.lblStatus.Text = (String_Errors(17)) & _
-                                            String.Format("{0:X6}", Hex(Pointer + (J / 2))) & String_LMsg(10) & _
+                                            String.Format("{0:X6}", Pointer + J) & String_LMsg(10) & _
                                             String.Format("{0:X6}", Hex(Buffer_RX(J + 3))) & _
                                             String.Format("{0:X6}", Hex(Buffer_RX(J + 4))) & " - File :" & _
                                             String.Format("{0:X6}", Hex(FlashMemory((Pointer + J) + 1))) & _
@@ -660,7 +678,7 @@ Module mod_BootDominoDFTouch_NORRORIX
                                 If I = 2 Then
 
                                     Frm.lblStatus.Text = (String_Errors(17)) & _
-                                    String.Format("{0:X6}", Hex(Pointer \ 2))
+                                    String.Format("{0:X6}", Pointer \ 2)
                                     Return (False)
 
                                 End If
@@ -685,6 +703,10 @@ Module mod_BootDominoDFTouch_NORRORIX
 
                 Next I
 
+                If I > 2 Then
+                    Frm.lblStatus.Text = (String_Warnings(2))
+                    Return (False)
+                End If
 
                 ' Pointer advances by FlashByteRead, which must be above zero for the loop to end.
                 Pointer = Pointer + SelectedMod.Module_Structure.FlashByteRead
