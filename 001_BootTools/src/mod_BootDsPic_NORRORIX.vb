@@ -151,8 +151,8 @@ Module mod_BootDsPic_NORRORIX
                                         ' A "#.#" placeholder version keeps the module name in
                                         ' FwRevString when no version could be read.
                                         FwRevString = SelectedMod.Module_Structure.Module_Name & " (" & String_Errors(12) & " Prev. FW Ver. #.#)" & " ---> "
+                                        Return False
                                     End If
-                                    Return False
                                 End If
                             End If
                         End If
@@ -163,6 +163,7 @@ Module mod_BootDsPic_NORRORIX
                                 FwRevString = SelectedMod.Module_Structure.Module_Name & " (" & String_Errors(12) & " Prev. FW Ver. #.#)" & " ---> "
                                 Return False
                             End If
+                            Return True
                         End If
                     End If
                 Next i
@@ -357,15 +358,14 @@ Module mod_BootDsPic_NORRORIX
                                             FlashMemory(Pointer + j + 0) = Buffer_RX(j + 6)
                                         Next j
                                         Exit For
-                                    Else
-                                        ErrorCounter += 1
-                                        .lblErr.Text = Format(ErrorCounter, "")
-                                        If i = 2 Then
-                                            .lblStatus.Text = String_Warnings(2)
-                                            Return False
-                                        End If
                                     End If
                                 End If
+                            End If
+                            ErrorCounter += 1
+                            .lblErr.Text = Format(ErrorCounter, "")
+                            If i = 2 Then
+                                .lblStatus.Text = String_Warnings(2)
+                                Return False
                             End If
                         Else
                             ErrorCounter += 1
@@ -479,15 +479,14 @@ Module mod_BootDsPic_NORRORIX
                                                 Next j
                                             End If
                                             Exit For
-                                        Else
-                                            ErrorCounter += 1
-                                            .lblErr.Text = Format(ErrorCounter, "")
-                                            If i = 2 Then
-                                                .lblStatus.Text = String_Warnings(2)
-                                                Return False
-                                            End If
                                         End If
                                     End If
+                                End If
+                                ErrorCounter += 1
+                                .lblErr.Text = Format(ErrorCounter, "")
+                                If i = 2 Then
+                                    .lblStatus.Text = String_Warnings(2)
+                                    Return False
                                 End If
                             Else
                                 ErrorCounter += 1
@@ -594,15 +593,15 @@ Module mod_BootDsPic_NORRORIX
                                         If i = 2 Then
                                             If Validate Then
                                                 If SelectedMod.Module_Structure.Module_ID <> &HE0 And SelectedMod.Module_Structure.Module_ID <> &HEF Then
-                                                    .lblStatus.Text = (String_Errors(21) & String.Format("{0:X6}", Hex(Pointer \ 2)))
+                                                    .lblStatus.Text = (String_Errors(21) & String.Format("{0:X6}", Pointer \ 2))
                                                 Else
-                                                    .lblStatus.Text = (String_Errors(21) & String.Format("{0:X6}", Hex(Pointer)))
+                                                    .lblStatus.Text = (String_Errors(21) & String.Format("{0:X6}", Pointer))
                                                 End If
                                             Else
                                                 If SelectedMod.Module_Structure.Module_ID <> &HE0 And SelectedMod.Module_Structure.Module_ID <> &HEF Then
-                                                    .lblStatus.Text = (String_Errors(18) & String.Format("{0:X6}", Hex(Pointer \ 2)))
+                                                    .lblStatus.Text = (String_Errors(18) & String.Format("{0:X6}", Pointer \ 2))
                                                 Else
-                                                    .lblStatus.Text = (String_Errors(18) & String.Format("{0:X6}", Hex(Pointer)))
+                                                    .lblStatus.Text = (String_Errors(18) & String.Format("{0:X6}", Pointer))
                                                 End If
                                             End If
                                             Return False
@@ -610,6 +609,10 @@ Module mod_BootDsPic_NORRORIX
                                     End If
                                 End If
                             End If
+                        End If
+                        If i = 2 Then
+                            .lblStatus.Text = String_Warnings(2)
+                            Return False
                         End If
                     Else
                         If i = 2 Then
@@ -671,6 +674,10 @@ Module mod_BootDsPic_NORRORIX
                                     End If
                                 End If
                             End If
+                        End If
+                        If i = 2 Then
+                            .lblStatus.Text = String_Warnings(2)
+                            Return False
                         End If
                     Else
                         If i = 2 Then
@@ -765,20 +772,20 @@ Module mod_BootDsPic_NORRORIX
                                                 Exit For
                                             End If
                                         End If
-                                        ' This is reached when a 6-byte reply has the wrong
-                                        ' command echo or a status other than NORRORIX_OK. Both count
-                                        ' as errors, and the same row is sent again.
-                                        ErrorCounter += 1
-                                        .lblErr.Text = Format(ErrorCounter, "")
-                                        If i = 2 Then
-                                            If SelectedMod.Module_Structure.Module_ID <> &HE0 And SelectedMod.Module_Structure.Module_ID <> &HEF Then
-                                                .lblStatus.Text = (String_Errors(14) & RightStr(("000000" & Hex(Pointer \ 2)), 6))
-                                            Else
-                                                .lblStatus.Text = (String_Errors(14) & RightStr(("000000" & Hex(Pointer)), 6))
-                                            End If
-                                            Return False
-                                        End If
                                     End If
+                                End If
+                                ' This is reached when a reply is NAKed, has the wrong length or
+                                ' command echo, or has a status other than NORRORIX_OK. All count
+                                ' as errors, and the same row is sent again.
+                                ErrorCounter += 1
+                                .lblErr.Text = Format(ErrorCounter, "")
+                                If i = 2 Then
+                                    If SelectedMod.Module_Structure.Module_ID <> &HE0 And SelectedMod.Module_Structure.Module_ID <> &HEF Then
+                                        .lblStatus.Text = (String_Errors(14) & RightStr(("000000" & Hex(Pointer \ 2)), 6))
+                                    Else
+                                        .lblStatus.Text = (String_Errors(14) & RightStr(("000000" & Hex(Pointer)), 6))
+                                    End If
+                                    Return False
                                 End If
                             Else
                                 ErrorCounter += 1
