@@ -98,6 +98,9 @@ Friend Module mod_BootPIC24F_NORRORIX
                             End If
                         End If
                     End If
+                    If Index = 2 Then
+                        Return False
+                    End If
                 Else
                     If Index = 2 Then
                         Return False
@@ -192,6 +195,11 @@ Friend Module mod_BootPIC24F_NORRORIX
                                 End If
                             End If
                         End If
+                        If Index = 2 Then
+                            .lblStatus.Text = String_Errors(10)
+                            FwRevString = SelectedMod.Module_Structure.Module_Name & " (" & String_Errors(12) & " Prev. FW Ver. #.#) ---> "
+                            Return False
+                        End If
                     Else
                         If Index = 2 Then
                             .lblStatus.Text = String_Warnings(2)
@@ -259,6 +267,9 @@ Friend Module mod_BootPIC24F_NORRORIX
                         Else
                             ' RIPETI
                             .lblStatus.Text = String_Errors(15)
+                            If Index = 2 Then
+                                Return False
+                            End If
                         End If
                     Else
                         If Index = 2 Then
@@ -319,6 +330,10 @@ Friend Module mod_BootPIC24F_NORRORIX
                                 End If
                             End If
                         End If
+                        If Index = 2 Then
+                            .lblStatus.Text = String_Errors(10)
+                            Return False
+                        End If
                     Else
                         If Index = 2 Then
                             Return False
@@ -350,7 +365,7 @@ Friend Module mod_BootPIC24F_NORRORIX
         With frm_UpdatePIC24F_NORRORIX
             Try
                 .pbStatus.Value = 0
-                .lblStatus.Text = "Reading: 0x" & String.Format("{0:X6}", Hex(StartAdd \ 2))
+                .lblStatus.Text = "Reading: 0x" & String.Format("{0:X6}", StartAdd \ 2)
 
                 Do
                     Buffer_TX(0) = 0
@@ -369,7 +384,7 @@ Friend Module mod_BootPIC24F_NORRORIX
                     ' StopAdd must exceed StartAdd, or this division has no finite result. For
                     ' example, StartAdd 0, StopAdd 0x8000 and Pointer 0x2000 give 25.
                     .pbStatus.Value = CInt(100 * (Pointer - StartAdd) / (StopAdd - StartAdd))
-                    .lblStatus.Text = "Reading: 0x" & String.Format("{0:X6}", Hex(Pointer \ 2))
+                    .lblStatus.Text = "Reading: 0x" & String.Format("{0:X6}", Pointer \ 2)
 
                     For Cont As Integer = 0 To 2
                         clsDriver.SendGeneric(frm_Handles, Buffer_TX, Buffer_TX.Length)
@@ -412,12 +427,16 @@ Friend Module mod_BootPIC24F_NORRORIX
                                         .lblErr.Text = Format(ErrorCounter, "")
 
                                         If Cont = 2 Then
-                                            .lblStatus.Text = String_Errors(16) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                                            .lblStatus.Text = String_Errors(16) & String.Format("{0:X6}", Pointer \ 2)
                                             Return False
                                         End If
 
                                     End If
                                 End If
+                            End If
+                            If Cont = 2 Then
+                                .lblStatus.Text = String_Errors(16) & String.Format("{0:X6}", Pointer \ 2)
+                                Return False
                             End If
                         Else
                             ErrorCounter += 1
@@ -465,7 +484,7 @@ Friend Module mod_BootPIC24F_NORRORIX
         With frm_UpdatePIC24F_NORRORIX
             Try
                 .pbStatus.Value = 0
-                .lblStatus.Text = String_Warnings(23) & String.Format("{0:X6}", Hex(StartAdd \ 2))
+                .lblStatus.Text = String_Warnings(23) & String.Format("{0:X6}", StartAdd \ 2)
 
                 Do
                     Buffer_TX(0) = 0
@@ -477,7 +496,7 @@ Friend Module mod_BootPIC24F_NORRORIX
                     Buffer_TX(6) = (SelectedMod.Module_Structure.FlashByteRead And &HFF)
 
                     .pbStatus.Value = CInt(100 * (Pointer - StartAdd) / (StopAdd - StartAdd))
-                    .lblStatus.Text = String_Warnings(24) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                    .lblStatus.Text = String_Warnings(24) & String.Format("{0:X6}", Pointer \ 2)
 
                     For Cont As Integer = 0 To 2
                         clsDriver.SendGeneric(frm_Handles, Buffer_TX, Buffer_TX.Length)
@@ -508,7 +527,7 @@ Friend Module mod_BootPIC24F_NORRORIX
                                                 ' The address shown is the word address of the
                                                 ' failing group. For example, Pointer 0x1000 and
                                                 ' Index 8 give 0x800 + 4 = 0x804.
-                                                .lblStatus.Text = String_Errors(17) & String.Format("{0:X6}", Hex(Pointer \ 2 + Index / 2)) & String_LMsg(10) & String.Format("{0:X6}", Hex(Buffer_RX(Index + 4))) & _
+                                                .lblStatus.Text = String_Errors(17) & String.Format("{0:X6}", Pointer \ 2 + Index \ 2) & String_LMsg(10) & String.Format("{0:X6}", Hex(Buffer_RX(Index + 4))) & _
                                                     String.Format("{0:X6}", Hex(Buffer_RX(Index + 5))) & String.Format("{0:X6}", Hex(Buffer_RX(Index + 6))) & " - File :" & _
                                                     String.Format("{0:X6}", Hex(FlashMemory(Pointer + Index + 2))) & String.Format("{0:X6}", Hex(FlashMemory(Pointer + Index + 1))) & String.Format("{0:X6}", Hex(FlashMemory(Pointer + Index + 0)))
                                                 Return False
@@ -520,11 +539,15 @@ Friend Module mod_BootPIC24F_NORRORIX
                                         .lblErr.Text = Format(ErrorCounter, "")
 
                                         If Cont = 2 Then
-                                            .lblStatus.Text = String_Errors(17) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                                            .lblStatus.Text = String_Errors(17) & String.Format("{0:X6}", Pointer \ 2)
                                             Return False
                                         End If
                                     End If
                                 End If
+                            End If
+                            If Cont = 2 Then
+                                .lblStatus.Text = String_Errors(17) & String.Format("{0:X6}", Pointer \ 2)
+                                Return False
                             End If
                         Else
                             ErrorCounter += 1
@@ -594,9 +617,9 @@ Friend Module mod_BootPIC24F_NORRORIX
                 Do
                     .pbStatus.Value = 0
                     If Validate Then
-                        .lblStatus.Text = String_Warnings(35) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                        .lblStatus.Text = String_Warnings(35) & String.Format("{0:X6}", Pointer \ 2)
                     Else
-                        .lblStatus.Text = String_Warnings(28) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                        .lblStatus.Text = String_Warnings(28) & String.Format("{0:X6}", Pointer \ 2)
                     End If
 
                     Buffer_TX(0) = 0
@@ -652,13 +675,21 @@ Friend Module mod_BootPIC24F_NORRORIX
                                     End If
                                     If Cont = 2 Then
                                         If Validate Then
-                                            .lblStatus.Text = String_Errors(21) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                                            .lblStatus.Text = String_Errors(21) & String.Format("{0:X6}", Pointer \ 2)
                                         Else
-                                            .lblStatus.Text = String_Errors(18) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                                            .lblStatus.Text = String_Errors(18) & String.Format("{0:X6}", Pointer \ 2)
                                         End If
                                         Return False
                                     End If
                                 End If
+                            End If
+                            If Cont = 2 Then
+                                If Validate Then
+                                    .lblStatus.Text = String_Errors(21) & String.Format("{0:X6}", Pointer \ 2)
+                                Else
+                                    .lblStatus.Text = String_Errors(18) & String.Format("{0:X6}", Pointer \ 2)
+                                End If
+                                Return False
                             End If
                         Else
                             If Cont = 2 Then
@@ -703,7 +734,7 @@ Friend Module mod_BootPIC24F_NORRORIX
         With frm_UpdatePIC24F_NORRORIX
             Try
                 .pbStatus.Value = 0
-                .lblStatus.Text = String_Warnings(12) & String.Format("{0:X6}", Hex(StartAdd \ 2))
+                .lblStatus.Text = String_Warnings(12) & String.Format("{0:X6}", StartAdd \ 2)
 
                 Do
                     Buffer_TX(0) = 0
@@ -725,7 +756,7 @@ Friend Module mod_BootPIC24F_NORRORIX
                     Next
 
                     .pbStatus.Value = CInt(100 * (Pointer - StartAdd) / (StopAdd - StartAdd))
-                    .lblStatus.Text = String_Warnings(12) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                    .lblStatus.Text = String_Warnings(12) & String.Format("{0:X6}", Pointer \ 2)
 
                     For Cont As Integer = 0 To 2
                         clsDriver.SendGeneric(frm_Handles, Buffer_TX, Buffer_TX.Length)
@@ -750,10 +781,14 @@ Friend Module mod_BootPIC24F_NORRORIX
                                     .lblErr.Text = Format(ErrorCounter, "")
 
                                     If Cont = 2 Then
-                                        .lblStatus.Text = String_Errors(14) & String.Format("{0:X6}", Hex(Pointer \ 2))
+                                        .lblStatus.Text = String_Errors(14) & String.Format("{0:X6}", Pointer \ 2)
                                         Return False
                                     End If
                                 End If
+                            End If
+                            If Cont = 2 Then
+                                .lblStatus.Text = String_Errors(14) & String.Format("{0:X6}", Pointer \ 2)
+                                Return False
                             End If
                         Else
                             ErrorCounter += 1
