@@ -159,6 +159,9 @@ Module mod_BootPIC32_NORRORIX
                             End If
                         End If
                     End If
+                    If i = 2 Then
+                        Return False
+                    End If
                 Else
                     If i = 2 Then
                         Return False
@@ -345,6 +348,10 @@ Module mod_BootPIC32_NORRORIX
                                     End If
                                 End If
                             End If
+                            If i = 2 Then
+                                .lblStatus.Text = String_Warnings(2)
+                                Return False
+                            End If
                         Else
                             ErrorCounter = ErrorCounter + 1
                             .lblErr.Text = Format(ErrorCounter, "")
@@ -423,6 +430,10 @@ Module mod_BootPIC32_NORRORIX
                                     End If
                                 End If
                             End If
+                            If i = 2 Then
+                                .lblStatus.Text = String_Warnings(2)
+                                Return False
+                            End If
                         Else
                             ErrorCounter = ErrorCounter + 1
                             .lblErr.Text = Format(ErrorCounter, "")
@@ -481,9 +492,9 @@ Module mod_BootPIC32_NORRORIX
             Try
                 .pbStatus.Value = 0
                 If Validate Then
-                    .lblStatus.Text = String_Warnings(35) & String.Format("{0:X6}", Hex(Pointer))
+                    .lblStatus.Text = String_Warnings(35) & String.Format("{0:X6}", Pointer)
                 Else
-                    .lblStatus.Text = String_Warnings(28) & String.Format("{0:X6}", Hex(Pointer))
+                    .lblStatus.Text = String_Warnings(28) & String.Format("{0:X6}", Pointer)
                 End If
                 Buffer_TX(0) = 0                            'Reserved Byte
                 Buffer_TX(1) = NORRORIX_WEBSPROGRAMFLASH          'BootTools NORRORIX Code Byte
@@ -526,15 +537,19 @@ Module mod_BootPIC32_NORRORIX
                                         .lblErr.Text = Format(ErrorCounter, "")
                                         If i = 2 Then
                                             If Validate Then
-                                                .lblStatus.Text = String_Errors(21) & String.Format("{0:X6}", Hex(Pointer))
+                                                .lblStatus.Text = String_Errors(21) & String.Format("{0:X6}", Pointer)
                                             Else
-                                                .lblStatus.Text = String_Errors(18) & String.Format("{0:X6}", Hex(Pointer))
+                                                .lblStatus.Text = String_Errors(18) & String.Format("{0:X6}", Pointer)
                                             End If
                                             Return False
                                         End If
                                     End If
                                 End If
                             End If
+                        End If
+                        If i = 2 Then
+                            .lblStatus.Text = String_Warnings(2)
+                            Return False
                         End If
                     Else
                         ErrorCounter = ErrorCounter + 1
@@ -619,6 +634,10 @@ Module mod_BootPIC32_NORRORIX
                                         Return False
                                     End If
                                 End If
+                            End If
+                            If i = 2 Then
+                                .lblStatus.Text = String_Warnings(2)
+                                Return False
                             End If
                         Else
                             ErrorCounter = ErrorCounter + 1
