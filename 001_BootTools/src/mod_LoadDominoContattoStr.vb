@@ -229,7 +229,7 @@ Module mod_LoadDominoContattoStr
                                 ' overwrites the earlier one.
                                 If StrComp(tmp, PIC_STR(k), CompareMethod.Text) = 0 Then
                                     'trovata la PIC
-                                    ReDim Preserve PIC_Tag_Array(k)
+                                    If PIC_Tag_Array Is Nothing OrElse k > UBound(PIC_Tag_Array) Then ReDim Preserve PIC_Tag_Array(k)
                                     PIC_Tag_Array(k) = i
                                     Exit For
                                 End If
@@ -253,7 +253,7 @@ Module mod_LoadDominoContattoStr
                             For k = 0 To UBound(DOMINO_MODULE_STR)
                                 If StrComp(tmp, DOMINO_MODULE_STR(k), CompareMethod.Text) = 0 Then
                                     'trovato il modulo
-                                    ReDim Preserve Module_Tag_Array(k)
+                                    If Module_Tag_Array Is Nothing OrElse k > UBound(Module_Tag_Array) Then ReDim Preserve Module_Tag_Array(k)
                                     Module_Tag_Array(k) = i
                                     Exit For
                                 End If
@@ -363,11 +363,12 @@ Module mod_LoadDominoContattoStr
         ' name below.
         For i = 0 To UBound(Tag_Array)
             'ricerco tutti i dati legati ad ogni pic
+            If Not TagAtRow(Data_Array, Tag_Array(i), PIC_STR(i)) Then Continue For
             index_start = Tag_Array(i) + 1
-            ' The window is counted in rows, not bounded by the next tag. It runs from the row
+            ' The window is counted in rows and ends early at the next tag line. It runs from the row
             ' after the tag through PIC_DATA_STR.Length rows further, which is Length + 1 rows.
-            ' With 22 keys and a tag at row 10, rows 11 to 33 are read. A block shorter than that
-            ' lets lines of the following block fall inside the window.
+            ' With 22 keys and a tag at row 10, at most rows 11 to 33 are read, so a block shorter
+            ' than that does not let lines of the following block fall inside the window.
             index_end = Tag_Array(i) + 1 + PIC_DATA_STR.Length
 
             For k = index_start To index_end
@@ -380,6 +381,7 @@ Module mod_LoadDominoContattoStr
                     ' An array passed ByVal still refers to the caller's array, so the trimmed
                     ' text is written back into the shared data array and is seen by later calls.
                     Data_Array(k) = Data_Array(k).Trim
+                    If Data_Array(k).StartsWith("[") Then Exit For
                     ' The key here is the text before the first '=' and is not trimmed. A space
                     ' before the '=' stays in the key and must then match the PIC_DATA_STR entry
                     ' exactly.
@@ -748,7 +750,8 @@ Module mod_LoadDominoContattoStr
             'ricerco tutti i dati legati ad ogni moduli
             index_start = Tag_Array(i) + 1
             ' Same fixed window as for PICs: DOMINO_DATA_STR.Length + 1 rows after the tag. With
-            ' 16 keys and a tag at row 40, rows 41 to 57 are read.
+            ' 16 keys and a tag at row 40, at most rows 41 to 57 are read, since reading stops at
+            ' the next tag line.
             index_end = Tag_Array(i) + 1 + DOMINO_DATA_STR.Length
 
             For k = index_start To index_end
@@ -757,6 +760,7 @@ Module mod_LoadDominoContattoStr
                 tmp = ""
                 If Not Data_Array(k) Is Nothing Then
                     Data_Array(k) = Data_Array(k).Trim
+                    If Data_Array(k).StartsWith("[") Then Exit For
                     If Data_Array(k).IndexOfAny(Array_remTag1) <> -1 Then
                         tmp = Data_Array(k).Remove(Data_Array(k).IndexOfAny(Array_remTag1), Data_Array(k).Length - Data_Array(k).IndexOfAny(Array_remTag1))
                         ' Unlike the PIC parser, the key is trimmed, so "KEY = 0x05" matches.
@@ -1572,6 +1576,14 @@ Module mod_LoadDominoContattoStr
     End Function
 
 
+    Private Function TagAtRow(ByVal Data_Array() As String, ByVal Row As Integer, ByVal Name As String) As Boolean
+        Dim tmp As String = ""
+        If Row > UBound(Data_Array) OrElse Data_Array(Row) Is Nothing Then Return False
+        If Data_Array(Row).IndexOf("["c) <> -1 Then tmp = Data_Array(Row).Remove(0, Data_Array(Row).IndexOf("["c) + 1)
+        If tmp.IndexOf("]"c) <> -1 Then tmp = tmp.Remove(tmp.IndexOf("]"c))
+        Return StrComp(tmp, Name, CompareMethod.Text) = 0
+    End Function
+
     ''' <summary>
     ''' Parses hex text into a number. Letters may be either case, and other characters are skipped.
     ''' Empty text returns 0, and so does text with no hex digit.
@@ -1622,12 +1634,12 @@ Module mod_LoadDominoContattoStr
                             Case Else
                         End Select
                     Case Else
-                        ' A non-hex character is cut out of the working copy and the index steps
-                        ' back so the next character is read at the same position. "0X1A" becomes
+                        ' A non-hex character is cut out of the working copy and the index stays
+                        ' put so the next character is read at the same position. "0X1A" becomes
                         ' "01A" and yields 0x1A = 26. Separators such as spaces, 'x' or 'h' are
                         ' therefore skipped rather than ending the parse.
                         tmp = tmp.Remove(i, 1)
-                        If i > 0 Then i -= 1
+                        Continue Do
                 End Select
                 i += 1
             Loop Until i >= tmp.Length
