@@ -237,6 +237,7 @@ e1:
             If j < cmbPort.Items.Count Then Exit For
         Next ix
         If Not OnLine Then
+            ClosePort()
             PortNumber = 0
             cmbPort.SelectedIndex = PortNumber
             lblInterface.Text = ""
@@ -461,6 +462,13 @@ e1:
     ''' </summary>
     Private Sub spCOM_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles spCOM.DataReceived
 
+        If Me.InvokeRequired Then
+            Try
+                Me.BeginInvoke(New System.IO.Ports.SerialDataReceivedEventHandler(AddressOf spCOM_DataReceived), sender, e)
+            Catch
+            End Try
+            Exit Sub
+        End If
         Dim ln As Integer
         Dim sp1 As System.IO.Ports.SerialPort
 
@@ -1037,6 +1045,8 @@ CType(ex.Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatu
                     IPTcpClient.Close()
                     IPTcpClient = Nothing
                 Else
+                    If Not IPTcpClient Is Nothing Then IPTcpClient.Close()
+                    IPTcpClient = Nothing
                     oRequest = Nothing
                 End If
                 Call EnableControls()
@@ -1053,7 +1063,11 @@ CType(ex.Response, System.Net.HttpWebResponse).StatusCode = System.Net.HttpStatu
     ''' by address reconnects using the name.
     ''' </summary>
     Private Sub chkServerName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkServerName.CheckedChanged
-        If chkServerName.Checked Then chkIP.Checked = False
-        chkIP.Checked = chkServerName.Checked
+        If chkServerName.Checked And chkIP.Checked Then
+            chkIP.Checked = False
+            chkServerName.Checked = True
+        Else
+            chkIP.Checked = chkServerName.Checked
+        End If
     End Sub
 End Class
