@@ -763,7 +763,7 @@ Module modCommon
 
         Dim a As Integer
         a = TickCount()
-        Do While TickCount() - a < msec
+        Do While ((TickCount() - a) And Integer.MaxValue) < msec
             Try
                 ' Exceptions thrown by handlers that DoEvents runs are swallowed, so the wait
                 ' still runs to its end.
@@ -1368,8 +1368,8 @@ Module modCommon
         If InStr(s, "DFGSM3") Then Return ID_DFGSM3
         If InStr(s, "DFGSM") Then Return ID_DFGSM
         If InStr(s, "DFCK3") Then Return ID_DFCK3
-        If InStr(s, "DFCC2") Then Return ID_DFCC2I
         If InStr(s, "DFCC2+O") Then Return ID_DFCC2O
+        If InStr(s, "DFCC2") Then Return ID_DFCC2I
         If InStr(s, "DFCK") Then Return ID_DFCK
         If InStr(s, "DFCC") Then Return ID_DFCC
         If InStr(s, "DFART") Then Return ID_DFART
