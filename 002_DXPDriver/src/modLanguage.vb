@@ -177,6 +177,7 @@ Module modLanguage
 
         'READ LANGUAGE FILE
         Dim oFile As New StreamReader(FileName, System.Text.Encoding.Default)
+        Try
 
         ' With no form, the [LMsg] section fills the shared message, error and warning tables.
         ' These are reset to a single element first, so each call replaces the previous language's
@@ -277,7 +278,7 @@ Module modLanguage
                                                 For i = 0 To c.Items.Count - 1
                                                     If TypeOf (c.Items(i)) Is System.Windows.Forms.ToolStripMenuItem Then
                                                         TmpMnu = CType(c.Items(i), System.Windows.Forms.ToolStripMenuItem)
-                                                        For Each TmpMnuItm As System.Windows.Forms.ToolStripMenuItem In TmpMnu.DropDown.Items
+                                                        For Each TmpMnuItm As System.Windows.Forms.ToolStripItem In TmpMnu.DropDown.Items
                                                             If TypeOf (TmpMnuItm) Is System.Windows.Forms.ToolStripMenuItem Then
                                                                 If Object_Property_Load(Nothing, TmpMnuItm, sObj, sLine, tt) = True Then Continue Do
                                                             End If
@@ -306,7 +307,9 @@ Module modLanguage
             End If
         Loop While Not sReadLine Is Nothing
 
-        oFile.Close()
+        Finally
+            oFile.Close()
+        End Try
 
     End Sub
 
@@ -351,16 +354,14 @@ Module modLanguage
         If Not c Is Nothing Then
             For Each TmpTBI As System.Windows.Forms.ToolStripItem In c.Items
                 sReadLine = sReadLine & TmpTBI.Name & ".Text=" & Chr(34) & Chr(34) & vbCrLf
-                For i = 0 To c.Items.Count - 1
-                    If TypeOf (c.Items(i)) Is System.Windows.Forms.ToolStripMenuItem Then
-                        TmpMnu = CType(c.Items(i), ToolStripMenuItem)
-                        For Each TmpMnuItm As System.Windows.Forms.ToolStripMenuItem In TmpMnu.DropDown.Items
-                            If TypeOf (TmpMnuItm) Is System.Windows.Forms.ToolStripMenuItem Then
-                                sReadLine = sReadLine & TmpMnuItm.Name & ".Text=" & Chr(34) & Chr(34) & vbCrLf
-                            End If
-                        Next
-                    End If
-                Next
+                If TypeOf (TmpTBI) Is System.Windows.Forms.ToolStripMenuItem Then
+                    TmpMnu = CType(TmpTBI, ToolStripMenuItem)
+                    For Each TmpMnuItm As System.Windows.Forms.ToolStripItem In TmpMnu.DropDown.Items
+                        If TypeOf (TmpMnuItm) Is System.Windows.Forms.ToolStripMenuItem Then
+                            sReadLine = sReadLine & TmpMnuItm.Name & ".Text=" & Chr(34) & Chr(34) & vbCrLf
+                        End If
+                    Next
+                End If
             Next
         End If
         If Not ss Is Nothing Then
