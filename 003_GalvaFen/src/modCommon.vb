@@ -435,7 +435,7 @@ Module modCommon
     Public Sub WaitFor(msec As Integer)
         Dim TC As Integer
         TC = TickCount()
-        Do While TickCount() - TC < msec
+        Do While ((TickCount() - TC) And &H7FFFFFFF) < msec
             ' Pumping messages keeps the UI responsive, but it also lets other event handlers,
             ' including re-entrant clicks, run before WaitFor returns.
             Application.DoEvents()
@@ -717,9 +717,8 @@ Module modCommon
         End Select
     End Function
     ''' <summary>
-    ''' Names must match the constants exactly, and the first match wins. MODSUN, DFMOD and MOD32I
-    ''' have no branch here, so they give ID_NONE. GetModuleNameFromID(ID_DFMOD) therefore does not
-    ''' round-trip back to ID_DFMOD.
+    ''' Names must match the constants exactly, and the first match wins. MODSUN and MOD32I
+    ''' have no branch here, so they give ID_NONE.
     ''' </summary>
     Public Function GetModuleIDFromName(s As String) As Byte
         If s = MOD8IA Then
@@ -940,6 +939,9 @@ Module modCommon
         End If
         If s = MODPQ5 Then
             Return ID_MODPQ5
+        End If
+        If s = DFMOD Then
+            Return ID_DFMOD
         End If
         If s = MODV Then
             Return ID_MODV
