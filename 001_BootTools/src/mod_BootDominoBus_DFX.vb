@@ -583,7 +583,7 @@ Friend Module mod_BootDominoBus_DFX
                 End If
                 .lblStatus.Text = String_Warnings(6)
                 Tf = TickCount
-            Loop While Tf - t < msec
+            Loop While ((Tf - t) And &H7FFFFFFF) < msec
             .lblStatus.Text = String_Warnings(8)
             Return False
         End With

@@ -65,7 +65,7 @@ Module mod_PublicFunctions
         Do
             Application.DoEvents()
             dwEnd = TickCount()
-        Loop While (dwEnd - dwStart) < msec
+        Loop While ((dwEnd - dwStart) And &H7FFFFFFF) < msec
         Return True
     End Function
 
