@@ -361,7 +361,7 @@ SONext:     'End of the loop
                     End If
                 End If
             End If
-            lblID.Text = ""
+            ClosePort()
         End If
 
         EnableControls()
@@ -1041,12 +1041,15 @@ SP_EndofCMBValidation:
     End Sub
 
     Private Sub chkServerName_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkServerName.CheckedChanged
-        ' When checking, chkIP is first forced off so any existing link is closed. The next line
-        ' then reconnects using the server name. Unchecking just disconnects.
-        If chkServerName.Checked = True Then
+        ' When checking while connected, chkIP is first forced off, which closes the link and clears
+        ' this box; ticking it again then reconnects using the server name. Otherwise chkIP follows
+        ' the box: checking connects by name, unchecking disconnects.
+        If chkServerName.Checked = True And chkIP.Checked = True Then
             chkIP.Checked = False
+            chkServerName.Checked = True
+        Else
+            chkIP.Checked = chkServerName.Checked
         End If
-        chkIP.Checked = chkServerName.Checked
 
 
     End Sub
