@@ -125,7 +125,7 @@ Public Class Frm_UpdateDsPic_NORRORIX
     End Sub
 
     Private Sub BtnActivate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnActivate.Click
-        Dim Fl_CancelBoot As Boolean
+        Dim Fl_FwRevAccepted As Boolean
 
         lblErr.Text = "0"
 
@@ -171,10 +171,9 @@ Public Class Frm_UpdateDsPic_NORRORIX
                 'comtimeout as to be let at 5 sec for that means
                 ComTimeout = 6500
 
-                ' Fl_CancelBoot is True when TestingFwRev accepted the revision, and only then is
-                ' the boot request sent.
-                Fl_CancelBoot = TestingFwRev(McpDfcp_Main_FW_Rev)
-                If Fl_CancelBoot Then
+                ' The boot request is sent only when TestingFwRev accepts the revision.
+                Fl_FwRevAccepted = TestingFwRev(McpDfcp_Main_FW_Rev)
+                If Fl_FwRevAccepted Then
                     lblStatus.Text = String_Warnings(48)
                     'stop and restart, job done by hsyco machine
                     NORRORIX_BootHsyco_StopStart(Me.Handle, False)
@@ -217,8 +216,8 @@ Public Class Frm_UpdateDsPic_NORRORIX
                 lblStatus.Text = String_Warnings(5)
                 ' recap all button disable for activate boot
                 DisableButtonsHsyco()
-                Fl_CancelBoot = TestingFwRev(McpDfcp_Main_FW_Rev)
-                If Fl_CancelBoot Then
+                Fl_FwRevAccepted = TestingFwRev(McpDfcp_Main_FW_Rev)
+                If Fl_FwRevAccepted Then
                     ' Module 239 skips the 18F revision check and always gets the boot request.
                     If (SelectedMod.Module_Structure.Module_ID = 239) Then
                         ' request dspic to enter in boot mode
