@@ -3,8 +3,8 @@
 ' It is not real firmware. It plays one board: a NORRORIX board (GalvaFen frames) or, with an
 ' interface kind, a DXP interface with one bus module behind it (DXPDriver frames). Every answer is
 ' computed from the request and the state held here (memory image, boot mode, RAM map, clock).
-' Frames and check bytes: the top of 002_DXPDriver/src/modProcess.vb and
-' 003_GalvaFen/src/modProcess.vb. Answer(frame) is bytes-in, bytes-out.
+' Frames and check bytes: the top of DXPDriver/src/modProcess.vb and
+' GalvaFen/src/modProcess.vb. Answer(frame) is bytes-in, bytes-out.
 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 Public Class clsBoard
     ''''' Configuration (command line) '''''

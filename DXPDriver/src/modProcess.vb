@@ -1,7 +1,7 @@
 ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 ' Coda delle richieste DXP, costruzione e invio delle trame, controllo delle risposte.
 '
-' Frames (NORRORIX check bytes as in 003_GalvaFen/src/modProcess.vb):
+' Frames (NORRORIX check bytes as in GalvaFen/src/modProcess.vb):
 '  - Direct (DFRS, DFUSB, DFAPP): [SlaveAddress][code][d0][d1][d2][d3][check], 7 bytes both ways;
 '    the answer's payload starts at DXPData = 2.
 '  - DXP+ (DFTS, DFCP, DFPRO, DFWEB option with DXPData = 3, and always for X/Y/U/_):
