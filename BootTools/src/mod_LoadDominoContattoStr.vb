@@ -278,7 +278,7 @@ Module mod_LoadDominoContattoStr
                             For k = 0 To UBound(CONTATTO_MODULE_STR)
                                 If StrComp(tmp, CONTATTO_MODULE_STR(k), CompareMethod.Text) = 0 Then
                                     'trovato il modulo
-                                    ReDim Preserve Module_Tag_Array(k)
+                                    If Module_Tag_Array Is Nothing OrElse k > UBound(Module_Tag_Array) Then ReDim Preserve Module_Tag_Array(k)
                                     Module_Tag_Array(k) = i
                                     Exit For
                                 End If
@@ -303,7 +303,7 @@ Module mod_LoadDominoContattoStr
                             For k = 0 To UBound(BRALEBEX_TAG_MODULE_STR)
                                 If StrComp(tmp, BRALEBEX_TAG_MODULE_STR(k), CompareMethod.Text) = 0 Then
                                     'trovato il modulo
-                                    ReDim Preserve Module_Tag_Array(k)
+                                    If Module_Tag_Array Is Nothing OrElse k > UBound(Module_Tag_Array) Then ReDim Preserve Module_Tag_Array(k)
                                     Module_Tag_Array(k) = i
                                     Exit For
                                 End If
@@ -328,7 +328,7 @@ Module mod_LoadDominoContattoStr
                             For k = 0 To UBound(CYVATOR_TAG_MODULE_STR)
                                 If StrComp(tmp, CYVATOR_TAG_MODULE_STR(k), CompareMethod.Text) = 0 Then
                                     'trovato il modulo
-                                    ReDim Preserve Module_Tag_Array(k)
+                                    If Module_Tag_Array Is Nothing OrElse k > UBound(Module_Tag_Array) Then ReDim Preserve Module_Tag_Array(k)
                                     Module_Tag_Array(k) = i
                                     Exit For
                                 End If
@@ -997,6 +997,7 @@ Module mod_LoadDominoContattoStr
                 tmp = ""
                 If Not Data_Array(k) Is Nothing Then
                     Data_Array(k) = Data_Array(k).Trim
+                    If Data_Array(k).StartsWith("[") Then Exit For
                     If Data_Array(k).IndexOfAny(Array_remTag1) <> -1 Then
                         tmp = Data_Array(k).Remove(Data_Array(k).IndexOfAny(Array_remTag1), Data_Array(k).Length - Data_Array(k).IndexOfAny(Array_remTag1))
                         tmp = tmp.Trim
@@ -1196,6 +1197,7 @@ Module mod_LoadDominoContattoStr
                 tmp = ""
                 If Not Data_Array(k) Is Nothing Then
                     Data_Array(k) = Data_Array(k).Trim
+                    If Data_Array(k).StartsWith("[") Then Exit For
                     If Data_Array(k).IndexOfAny(Array_remTag1) <> -1 Then
                         tmp = Data_Array(k).Remove(Data_Array(k).IndexOfAny(Array_remTag1), Data_Array(k).Length - Data_Array(k).IndexOfAny(Array_remTag1))
                         tmp = tmp.Trim
@@ -1396,6 +1398,7 @@ Module mod_LoadDominoContattoStr
                 tmp = ""
                 If Not Data_Array(k) Is Nothing Then
                     Data_Array(k) = Data_Array(k).Trim
+                    If Data_Array(k).StartsWith("[") Then Exit For
                     If Data_Array(k).IndexOfAny(Array_remTag1) <> -1 Then
                         tmp = Data_Array(k).Remove(Data_Array(k).IndexOfAny(Array_remTag1), Data_Array(k).Length - Data_Array(k).IndexOfAny(Array_remTag1))
                         tmp = tmp.Trim
