@@ -601,6 +601,8 @@ Friend Module mod_BootPIC24F_NORRORIX
             PointerStop = Pointer + (&H400 * 2)
         ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H500 Then
             ' 16K PROGRAM FLASH
+            Pointer = CInt(SelectedMod.PIC_Structure(PicPointerArray).CodeValidationBlock + (&H800 \ 4) \ 2 - (&H1000 \ 2)) * 2
+            PointerStop = Pointer + (&H800 * 2)
         ElseIf SelectedMod.PIC_Structure(PicPointerArray).PIC_Code < &H600 Then
             ' Here the start is (CodeValidationBlock + 0x100 - 0x800) * 2. For example,
             ' CodeValidationBlock 0x4000 gives Pointer 0x7200, and the range covers 0x1000 bytes.

@@ -272,13 +272,13 @@ Module mod_HexConverter
                 Next
                 For lRow = 0 To .RowCount - 1
                     For lCol = 0 To .ColumnCount - 1
-                        lAddress = (FirstAddEEprom + lRow * 32 + lCol)
+                        lAddress = (FirstAddEEprom + lRow * 16 + lCol)
                         .Item(lCol, lRow).Value = RightStr("00" & Hex(EepromMemory(lAddress + 0)), 2)
                         lCol += 1
                         .Item(lCol, lRow).Value = RightStr("00" & Hex(EepromMemory(lAddress + 1)), 2)
-                        lCol += 2
+                        lCol += 1
                         .Item(lCol, lRow).Value = RightStr("00" & Hex(EepromMemory(lAddress + 2)), 2)
-                        lCol += 3
+                        lCol += 1
                         .Item(lCol, lRow).Value = RightStr("00" & Hex(EepromMemory(lAddress + 3)), 2)
                     Next
                 Next
@@ -441,8 +441,8 @@ Module mod_HexConverter
                     ' Strips the last six characters, which are the two-digit code plus the
                     ' extension, so "MODNAME3A.hex" leaves "MODNAME". The name must start with
                     ' Module_FileName, compared without regard to case. A name shorter than six
-                    ' characters makes Remove throw.
-                    FileNameTemp = FileName.Remove(FileName.Length - 6)
+                    ' characters leaves nothing, which matches no module.
+                    FileNameTemp = FileName.Remove(Math.Max(FileName.Length - 6, 0))
                     If InStr(FileNameTemp, SelectedMod.Module_Structure.Module_FileName, vbTextCompare) = 1 Then
                         ' A True result means a chip matched, and PicPointerArray and the buffers
                         ' have already been switched.
@@ -529,10 +529,15 @@ Module mod_HexConverter
 
 
         ' Keeps the two hex digits in front of the four-character extension: "MODNAME3A.hex"
-        ' becomes "3A.hex", then "3A", which is &H3A = 58.
-        FileNameToCheck = FileNameToCheck.Remove(0, FileNameToCheck.Length - 6)
-        FileNameToCheck = FileNameToCheck.Remove(2, 4)
-        PicServedFromFile = CType(Convert.ToInt16(FileNameToCheck, 16), Byte)
+        ' becomes "3A.hex", then "3A", which is &H3A = 58. A shorter name or other characters
+        ' there match no chip.
+        Try
+            FileNameToCheck = FileNameToCheck.Remove(0, FileNameToCheck.Length - 6)
+            FileNameToCheck = FileNameToCheck.Remove(2, 4)
+            PicServedFromFile = CType(Convert.ToInt16(FileNameToCheck, 16), Byte)
+        Catch ex As Exception
+            Return False
+        End Try
 
         Index1 = 0
         Do

@@ -155,6 +155,10 @@ Public Class HexFileTests
         Assert.Equal({String_Errors(6) & vbCrLf & String_Errors(8) & "DFTOUCH10.hex" & vbCrLf & String_Errors(9) & "df4iXX.HEX"}, Messages)
         OpenWithMenu("df4i32.hex")
         Assert.Equal({String_Errors(2)}, Messages)
+        OpenWithMenu("x.hex")                                 ' too short for a name and a code
+        Assert.Equal({String_Errors(6) & vbCrLf & String_Errors(8) & "x.hex" & vbCrLf & String_Errors(9) & "df4iXX.HEX"}, Messages)
+        OpenWithMenu("df4iXY.hex")                            ' no hex code
+        Assert.Equal({String_Errors(27)}, Messages)
         OpenWithMenu("df4i31.hex")
         Assert.Equal({String_Errors(6)}, Messages)
         Assert.False(File_Open)
